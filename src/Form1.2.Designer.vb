@@ -1,0 +1,64 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Audittab As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents lblAuditTime As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents lblAuditFailure As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblAuditSuccess As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents lblTotalHostsTobeAudited As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents lv1 As System.Windows.Forms.ListView
+    Friend WithEvents AuditReportTab As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lvMenu As System.Windows.Forms.ListView
+    Friend WithEvents lv2 As System.Windows.Forms.ListView
+    Friend WithEvents SnapTab As System.Windows.Forms.TabPage
+    Friend WithEvents SoftwareTab As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents lvInstalledIn As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents txtSelectedLicLimit As System.Windows.Forms.TextBox
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents txtSelectedSoftware As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblOutofLimit As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents lblTotalSoftwares As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lv4 As System.Windows.Forms.ListView
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lblHostname As System.Windows.Forms.Label
+    Friend WithEvents lblMain As System.Windows.Forms.Label
+    Friend WithEvents pbshowArrowright As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Public WithEvents Tv1 As System.Windows.Forms.TreeView
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents txtHostnameInput As System.Windows.Forms.TextBox
+    Friend WithEvents lblquickinfo As System.Windows.Forms.Label
+    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ListView2 As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lblAuditinProg As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripDropDownButton1 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ExporttoCsv As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReportTab As System.Windows.Forms.TabPage
+    Friend WithEvents lvReport As System.Windows.Forms.ListView
+    Friend WithEvents PrintableReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WbReport1 As System.Windows.Forms.WebBrowser
+    Friend WithEvents GeneratePrintableReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkFilter As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAddhost As System.Windows.Forms.CheckBox
+    Friend WithEvents ExportSoftwareListToCsvToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+End Class
