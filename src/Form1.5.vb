@@ -21,10 +21,10 @@ Partial Public Class Form1
 
         If UseAlt Then
             SendUpdate(Hostname, "Working", "Querying OS Key..(alt)")
-            DigitalProductID = Registry.GetBinaryAlt(altuser, altpass, Hostname, HKEY_LOCAL_MACHINE, "SOFTWARE\Microsoft\Windows NT\CurrentVersion\", "DigitalProductId", True, Nothing)
+            DigitalProductID = Registry.GetBinaryAlt(altuser, altpass, Hostname, HKey.LOCAL_MACHINE, "SOFTWARE\Microsoft\Windows NT\CurrentVersion\", "DigitalProductId", True, Nothing)
         Else
             SendUpdate(Hostname, "Working", "Querying OS Key..")
-            DigitalProductID = Registry.GetBinary(Hostname, HKEY_LOCAL_MACHINE, "SOFTWARE\Microsoft\Windows NT\CurrentVersion\", "DigitalProductId", True, Nothing)
+            DigitalProductID = Registry.GetBinary(Hostname, HKey.LOCAL_MACHINE, "SOFTWARE\Microsoft\Windows NT\CurrentVersion\", "DigitalProductId", True, Nothing)
         End If
 
 

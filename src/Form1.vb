@@ -12,6 +12,9 @@ Partial Public Class Form1
     '===ADDED  FOR ACTIVELOCK======================'
     Public MyActiveLock As ActiveLock3_6NET._IActiveLock
     Dim strKeyStorePath As String
+    ' Filled by Acquire: its message, the trial figures and the registered licence details.
+    Dim strMsg, strRemainingTrialDays, strRemainingTrialRuns, strTrialLength, strUsedDays, strExpirationDate As String
+    Dim strRegisteredUser, strRegisteredLevel, strLicenseClass, strMaxCount, strLicenseFileType As String
     '2. Product specific data
     Const LICENSE_ROOT = "SyriLio"     'Replace with the location in the registry where you will have your settings. 
     '=============================================================='

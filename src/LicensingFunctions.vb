@@ -60,4 +60,22 @@ Friend Module LicensingFunctions
         GetSystemDirectory(lpBuffer, nSize)
         Return LooseSpace(Left(lpBuffer, nSize))
     End Function
+
+    ''' <summary>
+    ''' Raises an error naming the licensing assembly when it is not beside the program.
+    ''' </summary>
+    Public Sub VerifyActiveLockNETdll()
+        Const LicensingDll As String = "ActiveLock3_6NET.dll"
+        If Not IO.File.Exists(IO.Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), LicensingDll)) Then
+            Err.Raise(vbObjectError + 1, "VerifyActiveLockNETdll", LicensingDll & " could not be found beside the program.")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Decoder of the program's hidden strings. No decoder ships with this build: the text is
+    ''' handed back as it is.
+    ''' </summary>
+    Public Function Dec(ByVal encoded As String) As String
+        Return encoded
+    End Function
 End Module
