@@ -289,6 +289,7 @@ license:
         frmSettings.chkShareAudit.Checked = My.Settings.ShareAudit
         frmSettings.chkUseraccountAudit.Checked = My.Settings.UserAccountAudit
         frmSettings.chkSoftwareAudit.Checked = My.Settings.SoftwareAudit
+        frmSettings.chkOSAudit.Checked = My.Settings.OperatingSystemAudit
         frmSettings.chkEnableScheduledAudits.Checked = My.Settings.EnableSchedules
         frmSettings.RbHostSchedule.Checked = My.Settings.HostSchedule
         frmSettings.RbIPSchedule.Checked = My.Settings.IPschedule
@@ -583,7 +584,6 @@ license:
             ' The input is used as a regular-expression pattern, upper-cased to match the
             ' upper-cased host names. An invalid pattern throws ArgumentException.
             If System.Text.RegularExpressions.Regex.IsMatch(nn.Text, UCase(txtHostnameInput.Text)) Then
-                Call ClearBackColor()
                 nn.BackColor = Color.Yellow
                 count += 1
             End If

@@ -60,7 +60,7 @@ Partial Public Class Form1
                 ' loop through continueAudit, so later records are never tried.
                 While credFile.Peek <> -1
                     Altcreds = credFile.ReadLine
-                    Altcreds = Crypto.Decrypt(Altcreds, "YOUR_CREDENTIAL_KEY")
+                    Altcreds = Crypto.Decrypt(Altcreds, "ENCRYPTION_KEY_PLACEHOLDER")
 
                     Dim Split() As String
                     ' After decryption a record is "flag|user|password". Only records whose flag

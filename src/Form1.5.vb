@@ -107,7 +107,7 @@ Partial Public Class Form1
                     ' name is shown, and the password is kept in Tag and displayed as the same
                     ' number of asterisks.
                     Do While sr.Peek <> -1
-                        thesplit = Crypto.Decrypt(sr.ReadLine, "<ALT_CREDENTIALS_PASSPHRASE>").Split("|")
+                        thesplit = Crypto.Decrypt(sr.ReadLine, "ENCRYPTION_KEY_PLACEHOLDER").Split("|")
                         line = thesplit(2)
                         frmSettings.lvAltCreds.Items.Add(thesplit(1))
                         frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).Tag = line
@@ -471,12 +471,12 @@ Partial Public Class Form1
 
 
     ''' <summary>
-    ''' Loads IPranges.txt into lv1, one row per address, then asks before starting the timer-driven
+    ''' Loads IpRanges.txt into lv1, one row per address, then asks before starting the timer-driven
     ''' audit.
     ''' </summary>
     Public Sub AddIPRangestoList()
         ' Add IP Ranges to collection list
-        Dim filePath As String = AppPath & "\IPranges.txt"
+        Dim filePath As String = AppPath & "\IpRanges.txt"
         Try
             If File.Exists(filePath) Then
                 lv1.Items.Clear()
@@ -557,7 +557,7 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub ScheduledAddIPRangestoList()
         ' Add IP Ranges to collection list
-        Dim filePath As String = AppPath & "\IPranges.txt"
+        Dim filePath As String = AppPath & "\IpRanges.txt"
 
 
         Try

@@ -859,11 +859,16 @@ Partial Public Class Form1
     Private Sub closeMsgbox(ByVal delay As Object)
 
         Thread.Sleep(CInt(delay) * 1000)
-        AppActivate(Me.Text)
-        ' 13 is the Enter virtual key, and flag 2 marks key up. The keys are sent after the delay
-        ' even if the box is already closed, so Enter then reaches whatever has focus.
-        keybd_event(13, 0, 0, 0)   'key down
-        keybd_event(13, 0, 2, 0)   'key up
+        ' Where the window can't be activated or keys can't be sent, the box stays open until the
+        ' user closes it.
+        Try
+            AppActivate(Me.Text)
+            ' 13 is the Enter virtual key, and flag 2 marks key up. The keys are sent after the delay
+            ' even if the box is already closed, so Enter then reaches whatever has focus.
+            keybd_event(13, 0, 0, 0)   'key down
+            keybd_event(13, 0, 2, 0)   'key up
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub txtSelectedLicLimit_KeyPress(sender As Object, e As KeyPressEventArgs)

@@ -869,6 +869,27 @@ Partial Public Class Form1
 
     End Sub
 
+    Private Sub ExportListedToHostsFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportListedToHostsFileToolStripMenuItem.Click
+        Dim SFD As New SaveFileDialog()
+
+        SFD.Filter = "Text file (*.txt)|*.txt"
+        SFD.InitialDirectory = GetFolderPath(SpecialFolder.Desktop)
+        SFD.Title = "Export listed hosts to file"
+        SFD.ShowDialog()
+        Dim FileName As String = SFD.FileName
+        If FileName = "" Then Exit Sub
+
+        ' One host a line, the format Load from Hosts File reads; group nodes are left out.
+        Using writer As New StreamWriter(FileName)
+            For Each group As TreeNode In Tv1.Nodes
+                For Each node As TreeNode In group.Nodes
+                    writer.WriteLine(node.Text)
+                Next
+            Next
+        End Using
+
+    End Sub
+
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         My.Forms.About.ShowDialog()
     End Sub

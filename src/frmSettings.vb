@@ -51,7 +51,7 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub lvAltCreds_Click(sender As Object, e As EventArgs)
+    Private Sub lvAltCreds_Click(sender As Object, e As EventArgs) Handles lvAltCreds.Click
         txtUsername.Text = lvAltCreds.FocusedItem.Text
         txtPassword.Text = CStr(lvAltCreds.Items(lvAltCreds.FocusedItem.Index).Tag)
 
