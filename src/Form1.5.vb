@@ -643,8 +643,8 @@ Partial Public Class Form1
         Dim snapLocation As String
         Dim dirPath As New DirectoryInfo(AppPath & "\collectionDB")
         For Each _file In dirPath.GetFiles("*.txt")
-            currentLocation = AppPath & "\collectionDB\" & _file.ToString
-            snapLocation = AppPath & "\SnapshotDB\" & _file.ToString
+            currentLocation = AppPath & "\collectionDB\" & _file.Name
+            snapLocation = AppPath & "\SnapshotDB\" & _file.Name
             If File.Exists(currentLocation) Then
                 ' An existing snapshot is replaced, not merged.
                 If File.Exists(snapLocation) Then File.Delete(snapLocation)

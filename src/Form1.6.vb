@@ -40,8 +40,8 @@ Partial Public Class Form1
 
         For Each fi In aryFi
 
-            collectionPath = AppPath + "\collectionDB\" + fi.ToString()
-            StartupPath = AppPath + "\SnapshotDB\" + fi.ToString
+            collectionPath = AppPath + "\collectionDB\" + fi.Name
+            StartupPath = AppPath + "\SnapshotDB\" + fi.Name
 
             If (File.Exists(collectionPath) And File.Exists(StartupPath)) Then
 
@@ -564,8 +564,8 @@ Partial Public Class Form1
             For Each fi In aryFi
 
 
-                collectionPath = AppPath + "\collectionDB\" & fi.ToString
-                StartupPath = AppPath + "\SnapshotDB\" + fi.ToString
+                collectionPath = AppPath + "\collectionDB\" & fi.Name
+                StartupPath = AppPath + "\SnapshotDB\" + fi.Name
 
                 If (File.Exists(collectionPath)) Then
 
@@ -625,8 +625,8 @@ Partial Public Class Form1
                 For Each fi In aryFi
 
 
-                    collectionPath = AppPath + "\collectionDB\" & fi.ToString
-                    StartupPath = AppPath + "\SnapshotDB\" + fi.ToString
+                    collectionPath = AppPath + "\collectionDB\" & fi.Name
+                    StartupPath = AppPath + "\SnapshotDB\" + fi.Name
 
                     If (File.Exists(collectionPath)) Then
 

@@ -555,7 +555,7 @@ Partial Public Class Form1
 
 
         For Each fi In aryFi
-            strDataFile = AppPath & "\collectionDB\" & fi.ToString
+            strDataFile = AppPath & "\collectionDB\" & fi.Name
 
             If File.Exists(strDataFile) Then
 

@@ -61,7 +61,7 @@ Partial Public Class Form1
             Next
 
             For Each dra In diar1
-                filepath = AppPath & "\collectionDB\" & dra.ToString
+                filepath = AppPath & "\collectionDB\" & dra.Name
                 If File.Exists(filepath) = True Then
                     StLblHardwareReportStatus.Text = "Hardware Report: Processing " & incr1 & "/" & lvReport.Items.Count
                     ' The file is reread once per column. Only lines tagged #1# or #7# whose third
@@ -182,7 +182,7 @@ Partial Public Class Form1
             lvSearch.Columns(0).Text = ""
 
             For Each dra In diar1
-                filepath = AppPath & "\collectionDB\" & dra.ToString
+                filepath = AppPath & "\collectionDB\" & dra.Name
                 If File.Exists(filepath) = True Then
                     ' The host name is the file name without extension in upper case, e.g.
                     ' pc01.txt becomes PC01.

@@ -1,25 +1,12 @@
-Imports System.IO
-
 Public Class StartTests
     <Fact>
     Public Sub OpensInTrialModeWithThePreAuditedHosts()
-        Dim db As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "collectionDB")
-        Directory.CreateDirectory(db)
-        For Each f As String In Directory.GetFiles(db) : File.Delete(f) : Next
-        File.WriteAllText(Path.Combine(db, "alpha.txt"), vbCrLf & "#1#HEAD#,Summary Information")
-        File.WriteAllText(Path.Combine(db, "beta.txt"), vbCrLf & "#1#HEAD#,Summary Information")
-
         Dim main As SyriLio.Form1 = Ui.MainForm()
-        Ui.Run(Sub()
-                   Assert.EndsWith("(trial)", main.Text)
-                   Assert.True(main.TrialVersion)
-                   Assert.True(main.llabel_purchase.Visible)
-                   Assert.Equal("..Pre Audited", main.Tv1.Nodes(0).Text)
-                   Assert.Equal({"ALPHA", "BETA"}, main.Tv1.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t))
-                   Assert.Equal("Loaded 2 host(s)", main.lblInfo.Text)
-                   Assert.Equal("Trial", SyriLio.My.MyProject.Forms.About.lbllicenseStatus.Text)
-                   Assert.Equal("20", SyriLio.My.MyProject.Forms.About.lblReglevel.Text)
-               End Sub)
+        Dim started = Ui.StartState
+        Assert.EndsWith("(trial)", started(0))
+        Assert.Equal({"True", "Loaded 2 host(s)", "Trial", "20", "..Pre Audited"}, started.Skip(1).Take(5))
+        Assert.Equal({"ALPHA", "BETA"}, started.Skip(6).OrderBy(Function(t) t))
+        Ui.Run(Sub() Assert.True(main.TrialVersion))
     End Sub
 End Class
 
