@@ -92,4 +92,135 @@ Public Class AuditTests
         Assert.Contains("127.0.0.4,Error. Port 135 not open", log)
         Assert.Contains("Total audit failure = 2", log)
     End Sub
+
+    <Fact>
+    Public Sub AuditsWithTheCheckedAlternateCredential()
+        Dim main = Ui.MainForm()
+        WmiHosts.EnsureStarted()
+        AppFiles.Reset()
+        File.WriteAllLines(AppFiles.InFolder("Altcreads.txt"), {
+            SyriLio.Crypto.Encrypt("0|auditor|wrong", "ENCRYPTION_KEY_PLACEHOLDER"),
+            SyriLio.Crypto.Encrypt("1|auditor|secret", "ENCRYPTION_KEY_PLACEHOLDER")})
+        SyriLio.My.MySettings.Default.UseAltCredentials = True
+        Try
+            WmiHosts.QuickAdd(main, WmiHosts.Guarded)
+            Ui.Run(Sub() main.PerformAuditToolStripMenuItem.PerformClick(), Function(d) DialogResult.Yes)
+            WmiHosts.WaitForAuditEnd(main)
+        Finally
+            SyriLio.My.MySettings.Default.UseAltCredentials = False
+            File.Delete(AppFiles.InFolder("Altcreads.txt"))
+        End Try
+        Assert.Equal("Finished:Audit Complete", WmiHosts.AuditRows(main)(WmiHosts.Guarded))
+        Assert.Contains("#1#,Operating system information,Product Key,BCDFG-HJKMP-QRTVW-XY234-6789B", WmiHosts.Audited("PC02"))
+    End Sub
+
+    <Fact>
+    Public Sub DefinesIpRangesAndAuditsTheCheckedOnes()
+        Dim main = Ui.MainForm()
+        WmiHosts.EnsureStarted()
+        AppFiles.Reset()
+        File.Delete(AppFiles.InFolder("IpRanges.txt"))
+        Dim added As String = Nothing
+        Ui.Run(Sub() main.ScanIPAddressRangesToolStripMenuItem.PerformClick(),
+               Function(d)
+                   Dim ranges = DirectCast(d, SyriLio.frmIPRange)
+                   For Each range As String() In {New String() {"127.0.0.2", "127.0.0.2"}, New String() {"127.0.1.250", "127.0.2.5"}, New String() {"127.0.0.9", "127.0.0.9"}}
+                       ranges.txtStartIP.Text = range(0)
+                       ranges.txtEndIP.Text = range(1)
+                       ranges.cmdAdd.PerformClick()
+                   Next
+                   ranges.LvIpList.Items(2).Selected = True
+                   ranges.cmdDel.PerformClick()
+                   ranges.LvIpList.Items(0).Checked = True
+                   added = String.Join(";", ranges.LvIpList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "-" & i.SubItems(1).Text & "=" & i.SubItems(2).Text))
+                   ranges.cmdSave.PerformClick()
+                   Return DialogResult.None
+               End Function)
+        Assert.Equal("127.0.0.2-127.0.0.2=1;127.0.1.250-127.0.2.5=10", added)
+        Dim reopened As String = Nothing
+        Ui.Run(Sub() SyriLio.My.MyProject.Forms.frmIPRange = Nothing)
+        Ui.Run(Sub() main.ToolbTipRangeAudit.PerformClick(),
+               Function(d)
+                   Dim ranges = DirectCast(d, SyriLio.frmIPRange)
+                   reopened = String.Join(";", ranges.LvIpList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.Checked))
+                   Return DialogResult.Cancel
+               End Function)
+        Assert.Equal("127.0.0.2=True;127.0.1.250=False", reopened)
+
+        Dim asked = Ui.Run(Sub() main.PerformAuditIPRangesToolStripMenuItem.PerformClick(), Function(d) DialogResult.Yes)
+        Assert.Equal({"Start Audit of listed [1] IPs?"}, asked)
+        WmiHosts.WaitForAuditEnd(main)
+        Assert.Equal({"127.0.0.2"}, WmiHosts.AuditRows(main).Keys)
+        Assert.Equal("Finished:Audit Complete", WmiHosts.AuditRows(main)("127.0.0.2"))
+        File.Delete(AppFiles.InFolder("IpRanges.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub AbortGracefullyStartsNoFurtherHosts()
+        Dim main = Ui.MainForm()
+        WmiHosts.EnsureStarted()
+        AppFiles.Reset()
+        SyriLio.My.MySettings.Default.MaxThreads = "1"
+        Try
+            WmiHosts.QuickAdd(main, WmiHosts.Open, WmiHosts.Open, WmiHosts.Open)
+            Ui.Run(Sub() main.ToolbTStartAudit.PerformClick(), Function(d) DialogResult.Yes)
+            Ui.Run(Sub() main.AbortGracefullyToolStripMenuItem.PerformClick())
+            Ui.Run(Sub()
+                       Assert.Equal("Audit stopped", main.lblInfo.Text)
+                       Assert.False(main.AuditInProg)
+                   End Sub)
+            Threading.Thread.Sleep(3000)
+            Ui.Run(Sub() Assert.Equal("", main.lv1.Items(2).SubItems(1).Text))
+        Finally
+            SyriLio.My.MySettings.Default.MaxThreads = "5"
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheScheduleStartsTheHostAuditOnceADay()
+        Dim main = Ui.MainForm()
+        WmiHosts.EnsureStarted()
+        AppFiles.Reset()
+        With SyriLio.My.MySettings.Default
+            .EnableSchedules = True : .HostSchedule = True : .IPschedule = False : .ScheduleHour = Date.Now.Hour
+        End With
+        Try
+            WmiHosts.QuickAdd(main, WmiHosts.Open)
+            Ui.Run(Sub()
+                       main.lv1.Items.Clear()
+                       main.LastScheduleAudit = Date.Today.AddDays(-1)
+                       AppFiles.Raise(main.tmrSchedule, "OnTick", EventArgs.Empty)
+                   End Sub)
+            WmiHosts.WaitForAuditEnd(main)
+            Assert.Equal("Finished:Audit Complete", WmiHosts.AuditRows(main)(WmiHosts.Open))
+            Ui.Run(Sub()
+                       Assert.Equal(Date.Today, main.LastScheduleAudit)
+                       main.lv1.Items.Clear()
+                       AppFiles.Raise(main.tmrSchedule, "OnTick", EventArgs.Empty)
+                       Assert.Equal(0, main.lv1.Items.Count)
+                   End Sub)
+        Finally
+            With SyriLio.My.MySettings.Default
+                .EnableSchedules = False : .HostSchedule = True : .ScheduleHour = 0
+            End With
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnUncheckedAuditOptionLeavesItsSectionOut()
+        Dim main = Ui.MainForm()
+        WmiHosts.EnsureStarted()
+        AppFiles.Reset()
+        SyriLio.My.MySettings.Default.ServicesAudit = False
+        Try
+            WmiHosts.QuickAdd(main, WmiHosts.Open)
+            Ui.Run(Sub() main.ToolbTStartAudit.PerformClick(), Function(d) DialogResult.Yes)
+            WmiHosts.WaitForAuditEnd(main)
+        Finally
+            SyriLio.My.MySettings.Default.ServicesAudit = True
+        End Try
+        Dim pc01 As String = WmiHosts.Audited("PC01")
+        Assert.DoesNotContain("#10#HEAD#,Services", pc01)
+        Assert.Contains("#11#HEAD#,Shared Folders", pc01)
+    End Sub
 End Class
