@@ -111,12 +111,13 @@ Partial Public Class Form1
         Dim _IsHostPingable As Boolean = False
 
         Try
-            ' AndAlso skips the ping when no network is available. The timeout is 1000 ms. Ping
-            ' and network exceptions leave the result False.
+            ' AndAlso skips the ping when no network is available. The timeout is 1000 ms. Ping,
+            ' network and name resolution exceptions leave the result False.
             _IsHostPingable = My.Computer.Network.IsAvailable AndAlso My.Computer.Network.Ping(HostName, 1000)
 
         Catch ex As NetworkInformation.PingException
         Catch ex As NetworkInformation.NetworkInformationException
+        Catch ex As SocketException
         End Try
 
         Return _IsHostPingable
