@@ -899,6 +899,7 @@ Partial Public Class Form1
             lvInstalledIn.Items.Clear()
             txtSelectedSoftware.BackColor = Color.White
             txtSelectedLicLimit.BackColor = Color.White
+            TabControl1.SelectedIndex = 3
             Try
                 ' RunWorkerAsync throws while the worker is busy, and the empty Catch makes a
                 ' repeated click do nothing.
@@ -908,7 +909,6 @@ Partial Public Class Form1
             Catch ex As Exception
             End Try
 
-            TabControl1.SelectedIndex = 3
 
         End If
     End Sub

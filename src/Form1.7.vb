@@ -37,14 +37,15 @@ Partial Public Class Form1
             txtSelectedLicLimit.BackColor = Color.White
 
 
-            ' RunWorkerAsync throws InvalidOperationException while BgSoft is still busy. Catching
-            ' it makes a repeated click only switch tabs and never start a second run.
+            ' The tab is shown before the worker fills lv4, so the list is laid out before it
+            ' changes. RunWorkerAsync throws InvalidOperationException while BgSoft is still busy.
+            ' Catching it makes a repeated click only switch tabs and never start a second run.
+            TabControl1.SelectedIndex = 3
             Try
                 BgSoft.RunWorkerAsync()
             Catch ex As Exception
 
             End Try
-            TabControl1.SelectedIndex = 3
         End If
 
     End Sub

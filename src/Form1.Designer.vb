@@ -543,7 +543,7 @@ Partial Class Form1
         Me.TableLayoutPanel3.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 20!))
         Me.TableLayoutPanel3.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 80!))
         Me.TableLayoutPanel3.Controls.Add(Me.Panel4, 0, 0)
-        Me.TableLayoutPanel3.Controls.Add(Me.TabControl1, 0, 1)
+        Me.TableLayoutPanel3.Controls.Add(Me.TabControl1, 1, 1)
         Me.TableLayoutPanel3.Controls.Add(Me.Panel1, 1, 0)
         Me.TableLayoutPanel3.Controls.Add(Me.Tv1, 0, 1)
         Me.TableLayoutPanel3.Dock = System.Windows.Forms.DockStyle.Fill

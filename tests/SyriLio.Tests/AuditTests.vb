@@ -1,13 +1,13 @@
 Imports System.IO
 
 ''' <summary>
-''' Two WMI host stand-ins on loopback, started once: PC01 on 127.0.0.2 takes the logon
-''' identity, PC02 on 127.0.0.3 only the account auditor/secret. Nothing listens on 127.0.0.4.
+''' Two WMI host stand-ins on loopback, started once: PC01 on 127.0.0.12 takes the logon
+''' identity, PC02 on 127.0.0.13 only the account auditor/secret. Nothing listens on 127.0.0.14.
 ''' </summary>
 Friend Module WmiHosts
-    Public Const Open As String = "127.0.0.2"
-    Public Const Guarded As String = "127.0.0.3"
-    Public Const Closed As String = "127.0.0.4"
+    Public Const Open As String = "127.0.0.12"
+    Public Const Guarded As String = "127.0.0.13"
+    Public Const Closed As String = "127.0.0.14"
     Private started As Boolean
 
     Public Sub EnsureStarted()
@@ -88,8 +88,8 @@ Public Class AuditTests
         Assert.False(File.Exists(Path.Combine(AppFiles.Folder, "collectionDB", "PC02.txt")))
 
         Dim log As String() = File.ReadAllLines(Directory.GetFiles(logs).Single())
-        Assert.Contains("127.0.0.2,Audit Complete", log)
-        Assert.Contains("127.0.0.4,Error. Port 135 not open", log)
+        Assert.Contains("127.0.0.12,Audit Complete", log)
+        Assert.Contains("127.0.0.14,Error. Port 135 not open", log)
         Assert.Contains("Total audit failure = 2", log)
     End Sub
 
@@ -124,7 +124,7 @@ Public Class AuditTests
         Ui.Run(Sub() main.ScanIPAddressRangesToolStripMenuItem.PerformClick(),
                Function(d)
                    Dim ranges = DirectCast(d, SyriLio.frmIPRange)
-                   For Each range As String() In {New String() {"127.0.0.2", "127.0.0.2"}, New String() {"127.0.1.250", "127.0.2.5"}, New String() {"127.0.0.9", "127.0.0.9"}}
+                   For Each range As String() In {New String() {"127.0.0.12", "127.0.0.12"}, New String() {"127.0.1.250", "127.0.2.5"}, New String() {"127.0.0.9", "127.0.0.9"}}
                        ranges.txtStartIP.Text = range(0)
                        ranges.txtEndIP.Text = range(1)
                        ranges.cmdAdd.PerformClick()
@@ -136,7 +136,7 @@ Public Class AuditTests
                    ranges.cmdSave.PerformClick()
                    Return DialogResult.None
                End Function)
-        Assert.Equal("127.0.0.2-127.0.0.2=1;127.0.1.250-127.0.2.5=10", added)
+        Assert.Equal("127.0.0.12-127.0.0.12=1;127.0.1.250-127.0.2.5=10", added)
         Dim reopened As String = Nothing
         Ui.Run(Sub() SyriLio.My.MyProject.Forms.frmIPRange = Nothing)
         Ui.Run(Sub() main.ToolbTipRangeAudit.PerformClick(),
@@ -145,13 +145,13 @@ Public Class AuditTests
                    reopened = String.Join(";", ranges.LvIpList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.Checked))
                    Return DialogResult.Cancel
                End Function)
-        Assert.Equal("127.0.0.2=True;127.0.1.250=False", reopened)
+        Assert.Equal("127.0.0.12=True;127.0.1.250=False", reopened)
 
         Dim asked = Ui.Run(Sub() main.PerformAuditIPRangesToolStripMenuItem.PerformClick(), Function(d) DialogResult.Yes)
         Assert.Equal({"Start Audit of listed [1] IPs?"}, asked)
         WmiHosts.WaitForAuditEnd(main)
-        Assert.Equal({"127.0.0.2"}, WmiHosts.AuditRows(main).Keys)
-        Assert.Equal("Finished:Audit Complete", WmiHosts.AuditRows(main)("127.0.0.2"))
+        Assert.Equal({WmiHosts.Open}, WmiHosts.AuditRows(main).Keys)
+        Assert.Equal("Finished:Audit Complete", WmiHosts.AuditRows(main)(WmiHosts.Open))
         File.Delete(AppFiles.InFolder("IpRanges.txt"))
     End Sub
 
