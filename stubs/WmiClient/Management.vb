@@ -164,7 +164,6 @@ Namespace System.Management
     End Class
 
     Public Class PropertyData
-        Public Property Name As String
         Public Property Value As Object
     End Class
 
@@ -175,7 +174,7 @@ Namespace System.Management
         End Sub
         Default Public ReadOnly Property Item(ByVal name As String) As PropertyData
             Get
-                Return New PropertyData With {.Name = name, .Value = owner(name)}
+                Return New PropertyData With {.Value = owner(name)}
             End Get
         End Property
     End Class
