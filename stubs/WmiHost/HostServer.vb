@@ -36,10 +36,6 @@ Public Class HostServer
         accepting.Start()
     End Sub
 
-    Public Sub [Stop]()
-        listener.Stop()
-    End Sub
-
     Private Sub Accept()
         Try
             Do
@@ -180,17 +176,12 @@ Public Class HostServer
                 If Not exists Then Return "OK" & vbLf & "RETURN" & vbTab & "2" & vbLf
                 Return "OK" & vbLf & "RETURN" & vbTab & "0" & vbLf & "sNames[]=" & String.Join(",", names) & vbLf
             Case "GetStringValue", "GetBinaryValue"
-                Dim prefix As String = If(method = "GetStringValue", valueName & "=", valueName & ":hex=")
-                For Each s As Section In host
-                    If Not s.Header.Equals(key, StringComparison.OrdinalIgnoreCase) Then Continue For
-                    For Each line As String In s.Lines
-                        If line.StartsWith(prefix, StringComparison.OrdinalIgnoreCase) Then
-                            Dim outName As String = If(method = "GetStringValue", "sValue=", "uValue:hex=")
-                            Return "OK" & vbLf & "RETURN" & vbTab & "0" & vbLf & outName & line.Substring(prefix.Length) & vbLf
-                        End If
-                    Next
-                Next
-                Return "OK" & vbLf & "RETURN" & vbTab & "1" & vbLf
+                Dim suffix As String = If(method = "GetStringValue", "", ":hex")
+                Dim value As String = host.Where(Function(s) s.Header.Equals(key, StringComparison.OrdinalIgnoreCase)).
+                                           Select(Function(s) s.Value(valueName & suffix)).FirstOrDefault(Function(v) v IsNot Nothing)
+                If value Is Nothing Then Return "OK" & vbLf & "RETURN" & vbTab & "1" & vbLf
+                Dim outName As String = If(method = "GetStringValue", "sValue", "uValue:hex")
+                Return "OK" & vbLf & "RETURN" & vbTab & "0" & vbLf & outName & "=" & value & vbLf
         End Select
         Return "ERR" & vbTab & "invalid" & vbTab & "Invalid method" & vbLf
     End Function
