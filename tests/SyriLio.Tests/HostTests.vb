@@ -111,9 +111,8 @@ Public Class HostTests
                    main.cmdSearch.PerformClick()
                    Assert.False(main.BgSearch.IsBusy)
                    main.txtSearchbox.Text = "office"
-                   main.cmdSearch.PerformClick()
                End Sub)
-        Ui.WaitFor(Function() Not main.BgSearch.IsBusy)
+        Ui.RunWorker(main.BgSearch, Sub() main.cmdSearch.PerformClick())
         Ui.Run(Sub()
                    Assert.Equal("2 of 3 audit files contains the search string", main.lvSearch.Columns(0).Text)
                    Dim rows = main.lvSearch.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & ":" & i.Text & "=" & i.SubItems(1).Text)

@@ -44,8 +44,8 @@ End Class
 
 Public Class SoftwareTests
     Private Shared Sub RunAccounting(ByVal main As SyriLio.Form1)
-        Ui.Run(Sub() main.EnumerateSoftwareInstallationsToolStripMenuItem1.PerformClick(), Function(d) DialogResult.Yes)
-        Ui.WaitFor(Function() Not main.BgSoft.IsBusy AndAlso main.lblInfo.Text = "Software accounting : Done.")
+        Ui.RunWorker(main.BgSoft, Sub() main.EnumerateSoftwareInstallationsToolStripMenuItem1.PerformClick(), Function(d) DialogResult.Yes)
+        Ui.WaitFor(Function() main.lblInfo.Text = "Software accounting : Done.")
     End Sub
 
     Private Shared Function Rows(ByVal list As ListView) As String()
@@ -136,8 +136,7 @@ Public Class ReportTests
         AppFiles.WriteAudit("PC02")
         Dim csv As String = AppFiles.InFolder("hardware.csv")
         File.Delete(csv)
-        Ui.Run(Sub() main.ReportOfAllHostsToolStripMenuItem.PerformClick())
-        Ui.WaitFor(Function() Not main.BgHardwareReport.IsBusy)
+        Ui.RunWorker(main.BgHardwareReport, Sub() main.ReportOfAllHostsToolStripMenuItem.PerformClick())
         Ui.Run(Sub()
                    Dim column = Function(name As String) main.lvReport.Columns.Cast(Of ColumnHeader).First(Function(c) c.Text = name).Index
                    Dim cells = main.lvReport.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(column("Host name")).Text & ":" & i.SubItems(column("CPU")).Text & ":" & i.SubItems(column("MAC Address")).Text & ":" & i.Text)

@@ -1,3 +1,4 @@
+Imports System.ComponentModel
 Imports System.Threading
 
 ''' <summary>
@@ -56,6 +57,26 @@ Friend Module Ui
         End While
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
         Return seen
+    End Function
+
+    ''' <summary>
+    ''' Runs the step, keeps the forms thread waiting while the worker it starts is in DoWork, then
+    ''' waits for the worker to end. The program's workers change controls from their own thread,
+    ''' and Mono's drawing does not always survive the forms thread painting them meanwhile.
+    ''' </summary>
+    Public Function RunWorker(ByVal worker As BackgroundWorker, ByVal stepAction As Action, Optional ByVal answer As Func(Of Form, DialogResult) = Nothing) As List(Of String)
+        Dim worked As New ManualResetEvent(False)
+        Dim signal As DoWorkEventHandler = Sub() worked.Set()
+        AddHandler worker.DoWork, signal
+        Try
+            Return Run(Sub()
+                           stepAction()
+                           If worker.IsBusy Then worked.WaitOne(60000)
+                       End Sub, answer)
+        Finally
+            RemoveHandler worker.DoWork, signal
+            WaitFor(Function() Not worker.IsBusy)
+        End Try
     End Function
 
     ''' <summary>
