@@ -353,14 +353,15 @@ license:
             PictureBox1.Image = img16x16.Images(16)
             Tv1.ExpandAll()
 
-            If Tv1.Nodes.Count < 2 Then 'db load failed
+            If masterNode.Nodes.Count = 0 Then 'db load failed
                 PictureBox1.Image = img16x16.Images(16)
                 lblHostname.Text = "Enumerate or add hosts.."
                 lblMain.Text = "--"
+            Else
+                PictureBox1.Image = img16x16.Images(6)
+                lblHostname.Text = "Select a host to view details.."
+                lblMain.Text = "--"
             End If
-            PictureBox1.Image = img16x16.Images(6)
-            lblHostname.Text = "Select a host to view details.."
-            lblMain.Text = "--"
 
 
             ' Ticks the group and every host. Any failure while ticking is ignored.
@@ -706,7 +707,7 @@ license:
             Directory.CreateDirectory(AppPath + "\logs\")
 
             ' Dots separate the time parts because colons are not allowed in Windows file names.
-            f = AppPath + "\logs\" + Format(Now, "yyyy-MM-dd_hh.mm.ss") & ".txt"
+            f = AppPath + "\logs\" + Format(Now, "yyyy-MM-dd_HH.mm.ss") & ".txt"
 
             ' A failure to write the log is ignored. The totals stay in the labels.
             Try

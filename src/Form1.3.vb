@@ -65,7 +65,12 @@ Partial Public Class Form1
         ' DoWork runs off the UI thread, so every list update goes through lv1.Invoke. That runs
         ' receiveListItem on the UI thread and waits for it to finish.
         lv1.Invoke(New receiveitem(AddressOf receiveListItem), New Object() {args._Hostname, "Working", "Started Audit of " & args._Hostname})
-        Audit(args._Hostname)
+        ' An error that escapes the audit ends the row as a failure, as PerformAudit's own do.
+        Try
+            Audit(args._Hostname)
+        Catch ex As Exception
+            SendUpdate(args._Hostname, "Finished", "Error. " & ex.Message)
+        End Try
 
     End Sub
 
@@ -151,6 +156,9 @@ Partial Public Class Form1
         Catch ex As NetworkInformation.PingException
 
         Catch ex As NetworkInformation.NetworkInformationException
+
+            Return "Fail"
+        Catch ex As SocketException
 
             Return "Fail"
 

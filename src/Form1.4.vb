@@ -54,73 +54,73 @@ Partial Public Class Form1
             ' If the file is absent, no connection is attempted. connectOK stays False, and the
             ' error sent at 963 carries no message text.
             If File.Exists(creadPath) Then
-                Dim credFile As New StreamReader(creadPath)
-                ' Each line of the file is one encrypted credential record, and records are tried
-                ' in file order. The first record that returns a Win32_ComputerSystem row ends the
-                ' loop through continueAudit, so later records are never tried.
-                While credFile.Peek <> -1
-                    Altcreds = credFile.ReadLine
-                    Altcreds = Crypto.Decrypt(Altcreds, "ENCRYPTION_KEY_PLACEHOLDER")
+                Using credFile As New StreamReader(creadPath)
+                    ' Each line of the file is one encrypted credential record, and records are tried
+                    ' in file order. The first record that returns a Win32_ComputerSystem row ends the
+                    ' loop through continueAudit, so later records are never tried.
+                    While credFile.Peek <> -1
+                        Altcreds = credFile.ReadLine
+                        Altcreds = Crypto.Decrypt(Altcreds, "ENCRYPTION_KEY_PLACEHOLDER")
 
-                    Dim Split() As String
-                    ' After decryption a record is "flag|user|password". Only records whose flag
-                    ' is "1" are attempted; the others are read and skipped.
-                    Split = Altcreds.Split("|")
+                        Dim Split() As String
+                        ' After decryption a record is "flag|user|password". Only records whose flag
+                        ' is "1" are attempted; the others are read and skipped.
+                        Split = Altcreds.Split("|")
 
-                    Try
-                        If Split(0) = "1" Then
-                            Try
-                                Dim ops As New ConnectionOptions
-                                ops.Username = Split(1)
-                                ops.Password = Split(2)
-                                ' These are kept for every later scope in this audit. connectOK
-                                ' becomes True only on a success, which leaves the loop at once,
-                                ' so when it is True these hold the record that worked.
-                                userName = Split(1)
-                                passWord = Split(2)
-                                Dim scope As New ManagementScope("\\" & Hostname & "\root\CIMV2", ops)
+                        Try
+                            If Split(0) = "1" Then
+                                Try
+                                    Dim ops As New ConnectionOptions
+                                    ops.Username = Split(1)
+                                    ops.Password = Split(2)
+                                    ' These are kept for every later scope in this audit. connectOK
+                                    ' becomes True only on a success, which leaves the loop at once,
+                                    ' so when it is True these hold the record that worked.
+                                    userName = Split(1)
+                                    passWord = Split(2)
+                                    Dim scope As New ManagementScope("\\" & Hostname & "\root\CIMV2", ops)
 
-                                scope.Options.Impersonation = ImpersonationLevel.Impersonate
-                                scope.Options.EnablePrivileges = True
-                                scope.Connect()
+                                    scope.Options.Impersonation = ImpersonationLevel.Impersonate
+                                    scope.Options.EnablePrivileges = True
+                                    scope.Connect()
 
-                                'obtain the base operating system information and then execute that method and return the values
-                                Dim query As New ObjectQuery("SELECT * FROM Win32_ComputerSystem")
+                                    'obtain the base operating system information and then execute that method and return the values
+                                    Dim query As New ObjectQuery("SELECT * FROM Win32_ComputerSystem")
 
-                                Dim search As New ManagementObjectSearcher(scope, query)
+                                    Dim search As New ManagementObjectSearcher(scope, query)
 
-                                ' If the query returns no rows, connectOK stays False and the next
-                                ' record is tried.
-                                For Each mo As ManagementObject In search.Get()
-                                    hostCSName = mo("Name")
-                                    connectOK = True
-                                    SendUpdate(Hostname, "Working", "Alt credentials Success. Continue audit..")
-                                    GoTo continueAudit
-                                Next
-                            Catch ex As Exception
-                                ' A failed record is reported with status "Finished", but the loop
-                                ' still goes on to the next record.
-                                SendUpdate(Hostname, "Finished", ex.Message)
-                                connectOK = False
-                                errString = ex.Message
-                            End Try
-                        End If
-                    Catch ex As System.Management.ManagementException
+                                    ' If the query returns no rows, connectOK stays False and the next
+                                    ' record is tried.
+                                    For Each mo As ManagementObject In search.Get()
+                                        hostCSName = mo("Name")
+                                        connectOK = True
+                                        SendUpdate(Hostname, "Working", "Alt credentials Success. Continue audit..")
+                                        GoTo continueAudit
+                                    Next
+                                Catch ex As Exception
+                                    ' A failed record is reported with status "Finished", but the loop
+                                    ' still goes on to the next record.
+                                    SendUpdate(Hostname, "Finished", ex.Message)
+                                    connectOK = False
+                                    errString = ex.Message
+                                End Try
+                            End If
+                        Catch ex As System.Management.ManagementException
 
-                        SendUpdate(Hostname, "Finished", ex.Message)
-                        connectOK = False
-                        errString = ex.Message
+                            SendUpdate(Hostname, "Finished", ex.Message)
+                            connectOK = False
+                            errString = ex.Message
 
-                    Catch ex As UnauthorizedAccessException
-                        SendUpdate(Hostname, "Finished", ex.Message)
-                        connectOK = False
-                        errString = ex.Message
-                    End Try
-                End While
-' This label is reached both after a success and after every record has failed, so the reader is
-' closed in both cases.
+                        Catch ex As UnauthorizedAccessException
+                            SendUpdate(Hostname, "Finished", ex.Message)
+                            connectOK = False
+                            errString = ex.Message
+                        End Try
+                    End While
+' This label is reached both after a success and after every record has failed, and Using closes
+' the reader then and when a record fails to decrypt.
 continueAudit:
-                credFile.Close()
+                End Using
             End If
         Else
             SendUpdate(Hostname, "Working", "Trying with Logon credentials..")
@@ -469,8 +469,8 @@ determineArch:
                             strAuditString.Append(vbCrLf & "#3#" & ",Core Details,Socket Designation," & mo("SocketDesignation"))
                             strAuditString.Append(vbCrLf & "#3#" & ",Core Details,Description," & mo("Description"))
                             strAuditString.Append(vbCrLf & "#3#" & ",Core Details,External Clock," & mo("ExtClock"))
-                            strAuditString.Append(vbCrLf & "#3#" & ",Core Details,L2 Cache Size," & mo("L2CacheSize") & " MB")
-                            strAuditString.Append(vbCrLf & "#3#" & ",Core Details,L3 Cache Size," & mo("L3CacheSize") & " MB")
+                            strAuditString.Append(vbCrLf & "#3#" & ",Core Details,L2 Cache Size," & mo("L2CacheSize") & " KB")
+                            strAuditString.Append(vbCrLf & "#3#" & ",Core Details,L3 Cache Size," & mo("L3CacheSize") & " KB")
 
                         Next
                     Catch ex As Exception
@@ -557,8 +557,9 @@ determineArch:
                         strAuditString.Append(vbCrLf & "#5#" & ",Video Adapter,DriverVersion," & mo("DriverVersion"))
                         hostDevice = mo("DriverDate")
                         ' DriverDate is a WMI datetime string. It is converted to a local DateTime
-                        ' and then back to text in the current culture.
-                        hostDevice = System.Management.ManagementDateTimeConverter.ToDateTime(hostDevice)
+                        ' and then back to text in the current culture; a controller without one
+                        ' gets an empty date.
+                        If hostDevice <> "" Then hostDevice = System.Management.ManagementDateTimeConverter.ToDateTime(hostDevice)
                         strAuditString.Append(vbCrLf & "#5#" & ",Video Adapter,Driver Date," & hostDevice)
 
                         ' AdapterRAM is converted from bytes to MB.
@@ -647,8 +648,6 @@ determineArch:
                             strAuditString.Append(vbCrLf & "#7#" & ",Network Information,DHCP Enabled," & mo("DHCPEnabled"))
                             strAuditString.Append(vbCrLf & "#7#" & ",Network Information,DHCP Server," & mo("DHCPServer"))
                             strAuditString.Append(vbCrLf & "#7#" & ",Network Information,DNS Domain," & mo("DNSDomain"))
-                            strAuditString.Append(vbCrLf & "#7#" & ",Network Information,DNS HostName," & mo("DNSHostName"))
-
                             strAuditString.Append(vbCrLf & "#7#" & ",Network Information,DNS HostName," & mo("DNSHostName"))
                         Catch ex As Exception
 
@@ -899,7 +898,7 @@ determineArch:
                         strAuditString.Append(vbCrLf & "#13#" & ",Program Files," & mo("FileName") & "," & mo("Caption"))
                     Next
 
-                    strAuditString.Append(vbCrLf & "#13#SUBHEAD#,Program Files")
+                    strAuditString.Append(vbCrLf & "#13#SUBHEAD#,Program Files (x86)")
 
                     ' Where this folder does not exist, no rows are written under this heading.
                     query = New ObjectQuery("SELECT * FROM CIM_Directory WHERE Drive='C:' AND Path='\\Program Files (x86)\\'")

@@ -102,24 +102,24 @@ Partial Public Class Form1
                     frmSettings.lvAltCreds.Items.Clear()
                     Dim line As String
                     Dim thesplit() As String
-                    Dim sr As New StreamReader(filePathAltCreds)
-                    ' Each line decrypts to "flag|name|password". Flag "1" checks the entry, the
-                    ' name is shown, and the password is kept in Tag and displayed as the same
-                    ' number of asterisks.
-                    Do While sr.Peek <> -1
-                        thesplit = Crypto.Decrypt(sr.ReadLine, "ENCRYPTION_KEY_PLACEHOLDER").Split("|")
-                        line = thesplit(2)
-                        frmSettings.lvAltCreds.Items.Add(thesplit(1))
-                        frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).Tag = line
-                        frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).SubItems.Add("*".PadRight(line.Length, "*"c))
-                        If thesplit(0) = "1" Then
-                            frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).Checked = True
-                        Else
-                            frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).Checked = False
-                        End If
+                    Using sr As New StreamReader(filePathAltCreds)
+                        ' Each line decrypts to "flag|name|password". Flag "1" checks the entry, the
+                        ' name is shown, and the password is kept in Tag and displayed as the same
+                        ' number of asterisks.
+                        Do While sr.Peek <> -1
+                            thesplit = Crypto.Decrypt(sr.ReadLine, "ENCRYPTION_KEY_PLACEHOLDER").Split("|")
+                            line = thesplit(2)
+                            frmSettings.lvAltCreds.Items.Add(thesplit(1))
+                            frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).Tag = line
+                            frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).SubItems.Add("*".PadRight(line.Length, "*"c))
+                            If thesplit(0) = "1" Then
+                                frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).Checked = True
+                            Else
+                                frmSettings.lvAltCreds.Items(frmSettings.lvAltCreds.Items.Count - 1).Checked = False
+                            End If
 
-                    Loop
-                    sr.Close()
+                        Loop
+                    End Using
                 End If
             Catch ex As Exception
                 ' A line that fails to decrypt or has fewer than three fields ends loading,
@@ -172,23 +172,24 @@ Partial Public Class Form1
             pbshowArrowright.Visible = True
             lblMain.Text = "Summary Information"
 
-            Dim sr As New StreamReader(curFil)
-            Do While sr.Peek <> -1
-                ' Each line of a host's collection file is comma-separated and starts with a tag.
-                ' A "#1#" line holds group, name and value in fields 1 to 3, and a comma inside a
-                ' value would shift them.
-                lineparts = sr.ReadLine.Trim.Split(",")
-                If String.Compare(lineparts(0), "#1#") = 0 Then
-                    thisline = lineparts(1)
+            Using sr As New StreamReader(curFil)
+                Do While sr.Peek <> -1
+                    ' Each line of a host's collection file is comma-separated and starts with a tag.
+                    ' A "#1#" line holds group, name and value in fields 1 to 3, and a comma inside a
+                    ' value would shift them. A shorter line is padded with empty fields.
+                    lineparts = sr.ReadLine.Trim.Split(",")
+                    If lineparts.Length < 4 Then ReDim Preserve lineparts(3)
+                    If String.Compare(lineparts(0), "#1#") = 0 Then
+                        thisline = lineparts(1)
 
-                    Dim Variable As String
-                    Dim Value As String
-                    Variable = lineparts(2)
-                    Value = lineparts(3)
-                    lv2.Items.Add(New ListViewItem(New String() {Variable, Value, thisline}))
-                End If
-            Loop
-            sr.Close()
+                        Dim Variable As String
+                        Dim Value As String
+                        Variable = lineparts(2)
+                        Value = lineparts(3)
+                        lv2.Items.Add(New ListViewItem(New String() {Variable, Value, thisline}))
+                    End If
+                Loop
+            End Using
 
             ' Image index 0 on the selected node switches to the snapshot tab and shows the
             ' differences; otherwise that tab is disabled.
@@ -483,51 +484,51 @@ Partial Public Class Form1
                 lv1.SmallImageList = img16x16
 
                 Dim line1, line2 As String
-                Dim sr As New System.IO.StreamReader(filePath)
-                Do While sr.Peek <> -1
-                    ' Each line is "flag,start,end", and only ranges with flag "1" are expanded. A
-                    ' line with fewer than three fields or an unparsable address throws and is
-                    ' reported as a corrupt file; the addresses already listed stay.
-                    Dim lineparts() As String = sr.ReadLine.Split(",")
-                    line1 = lineparts(1)
-                    line2 = lineparts(2)
-                    If lineparts(0) = "1" Then
-                        Dim ipAddressStart As IPAddress = IPAddress.Parse(line1)
-                        Dim ipAddress2 As IPAddress = IPAddress.Parse(line2)
+                Using sr As New System.IO.StreamReader(filePath)
+                    Do While sr.Peek <> -1
+                        ' Each line is "flag,start,end", and only ranges with flag "1" are expanded. A
+                        ' line with fewer than three fields or an unparsable address throws and is
+                        ' reported as a corrupt file; the addresses already listed stay.
+                        Dim lineparts() As String = sr.ReadLine.Split(",")
+                        line1 = lineparts(1)
+                        line2 = lineparts(2)
+                        If lineparts(0) = "1" Then
+                            Dim ipAddressStart As IPAddress = IPAddress.Parse(line1)
+                            Dim ipAddress2 As IPAddress = IPAddress.Parse(line2)
 
-                        ' with stop-- Convert IPAddress Object To UInt32
-                        Dim byteArray() As Byte
-                        byteArray = ipAddressStart.GetAddressBytes
-                        Array.Reverse(byteArray)
-                        Dim byteArray2() As Byte
-                        byteArray2 = ipAddress2.GetAddressBytes
-                        Array.Reverse(byteArray2)
-                        ' The loop below covers every address from start to end inclusive. When
-                        ' the start is above the end, nothing is added for that range.
-                        Dim uint As UInt32 = BitConverter.ToUInt32(byteArray, 0)
-                        Dim uint2 As UInt32 = BitConverter.ToUInt32(byteArray2, 0)
+                            ' with stop-- Convert IPAddress Object To UInt32
+                            Dim byteArray() As Byte
+                            byteArray = ipAddressStart.GetAddressBytes
+                            Array.Reverse(byteArray)
+                            Dim byteArray2() As Byte
+                            byteArray2 = ipAddress2.GetAddressBytes
+                            Array.Reverse(byteArray2)
+                            ' The loop below covers every address from start to end inclusive. When
+                            ' the start is above the end, nothing is added for that range.
+                            Dim uint As UInt32 = BitConverter.ToUInt32(byteArray, 0)
+                            Dim uint2 As UInt32 = BitConverter.ToUInt32(byteArray2, 0)
 
-                        ' Convert Back From UInt32 To IPAddress Object
-                        For i = uint To uint2
-                            Dim byteArray1 As Byte() = BitConverter.GetBytes(i)
-                            Array.Reverse(byteArray1)
-                            Dim ipAddress1 = New IPAddress(byteArray1)
-                            Dim chk() As String = ipAddress1.ToString.Split(".")
+                            ' Convert Back From UInt32 To IPAddress Object
+                            For i As Long = uint To uint2
+                                Dim byteArray1 As Byte() = BitConverter.GetBytes(CUInt(i))
+                                Array.Reverse(byteArray1)
+                                Dim ipAddress1 = New IPAddress(byteArray1)
+                                Dim chk() As String = ipAddress1.ToString.Split(".")
 
-                            ' Addresses whose last octet is 0 or 255 are never listed.
-                            If Not chk(3) = "0" And Not chk(3) = "255" Then
-                                ' MaxHost caps the total across all ranges. Exit For leaves only
-                                ' this range, so each later range stops at its first eligible
-                                ' address.
-                                If lv1.Items.Count >= MaxHost Then Exit For
-                                Dim lvitem As ListViewItem = lv1.Items.Add(ipAddress1.ToString, 2)
-                                lvitem.SubItems.Add("")
-                                lvitem.SubItems.Add("")
-                            End If
-                        Next i
-                    End If
-                Loop
-                sr.Close()
+                                ' Addresses whose last octet is 0 or 255 are never listed.
+                                If Not chk(3) = "0" And Not chk(3) = "255" Then
+                                    ' MaxHost caps the total across all ranges. Exit For leaves only
+                                    ' this range, so each later range stops at its first eligible
+                                    ' address.
+                                    If lv1.Items.Count >= MaxHost Then Exit For
+                                    Dim lvitem As ListViewItem = lv1.Items.Add(ipAddress1.ToString, 2)
+                                    lvitem.SubItems.Add("")
+                                    lvitem.SubItems.Add("")
+                                End If
+                            Next i
+                        End If
+                    Loop
+                End Using
             End If
         Catch ex As Exception
             MessageBox.Show("Corrupt IP Ranges File.")
@@ -566,42 +567,42 @@ Partial Public Class Form1
                 lv1.SmallImageList = img16x16
 
                 Dim line1, line2 As String
-                Dim sr As New System.IO.StreamReader(filePath)
-                Do While sr.Peek <> -1
-                    Dim lineparts() As String = sr.ReadLine.Split(",")
-                    line1 = lineparts(1)
-                    line2 = lineparts(2)
-                    If lineparts(0) = "1" Then
-                        Dim ipAddressStart As IPAddress = IPAddress.Parse(line1)
-                        Dim ipAddress2 As IPAddress = IPAddress.Parse(line2)
+                Using sr As New System.IO.StreamReader(filePath)
+                    Do While sr.Peek <> -1
+                        Dim lineparts() As String = sr.ReadLine.Split(",")
+                        line1 = lineparts(1)
+                        line2 = lineparts(2)
+                        If lineparts(0) = "1" Then
+                            Dim ipAddressStart As IPAddress = IPAddress.Parse(line1)
+                            Dim ipAddress2 As IPAddress = IPAddress.Parse(line2)
 
-                        ' with stop-- Convert IPAddress Object To UInt32
-                        Dim byteArray() As Byte
-                        byteArray = ipAddressStart.GetAddressBytes
-                        Array.Reverse(byteArray)
-                        Dim byteArray2() As Byte
-                        byteArray2 = ipAddress2.GetAddressBytes
-                        Array.Reverse(byteArray2)
-                        Dim uint As UInt32 = BitConverter.ToUInt32(byteArray, 0)
-                        Dim uint2 As UInt32 = BitConverter.ToUInt32(byteArray2, 0)
+                            ' with stop-- Convert IPAddress Object To UInt32
+                            Dim byteArray() As Byte
+                            byteArray = ipAddressStart.GetAddressBytes
+                            Array.Reverse(byteArray)
+                            Dim byteArray2() As Byte
+                            byteArray2 = ipAddress2.GetAddressBytes
+                            Array.Reverse(byteArray2)
+                            Dim uint As UInt32 = BitConverter.ToUInt32(byteArray, 0)
+                            Dim uint2 As UInt32 = BitConverter.ToUInt32(byteArray2, 0)
 
-                        ' Convert Back From UInt32 To IPAddress Object
-                        For i = uint To uint2
-                            Dim byteArray1 As Byte() = BitConverter.GetBytes(i)
-                            Array.Reverse(byteArray1)
-                            Dim ipAddress1 = New IPAddress(byteArray1)
-                            Dim chk() As String = ipAddress1.ToString.Split(".")
+                            ' Convert Back From UInt32 To IPAddress Object
+                            For i As Long = uint To uint2
+                                Dim byteArray1 As Byte() = BitConverter.GetBytes(CUInt(i))
+                                Array.Reverse(byteArray1)
+                                Dim ipAddress1 = New IPAddress(byteArray1)
+                                Dim chk() As String = ipAddress1.ToString.Split(".")
 
-                            If Not chk(3) = "0" And Not chk(3) = "255" Then
-                                If lv1.Items.Count >= MaxHost Then Exit For
-                                Dim lvitem As ListViewItem = lv1.Items.Add(ipAddress1.ToString, 2)
-                                lvitem.SubItems.Add("")
-                                lvitem.SubItems.Add("")
-                            End If
-                        Next i
-                    End If
-                Loop
-                sr.Close()
+                                If Not chk(3) = "0" And Not chk(3) = "255" Then
+                                    If lv1.Items.Count >= MaxHost Then Exit For
+                                    Dim lvitem As ListViewItem = lv1.Items.Add(ipAddress1.ToString, 2)
+                                    lvitem.SubItems.Add("")
+                                    lvitem.SubItems.Add("")
+                                End If
+                            Next i
+                        End If
+                    Loop
+                End Using
             End If
         Catch ex As Exception
             MessageBox.Show("Corrupt IP Ranges File.")

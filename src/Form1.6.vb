@@ -46,6 +46,7 @@ Partial Public Class Form1
             If (File.Exists(collectionPath) And File.Exists(StartupPath)) Then
 
                 Dim hostname As String = UCase(Path.GetFileNameWithoutExtension(fi.ToString()))
+                snap = New String() {} : current = New String() {}
 
                 ' snap is filled from the collection file and current from the snapshot file.
                 ' ShowConfigDiff fills and labels its rows the same way.
@@ -96,8 +97,8 @@ Partial Public Class Form1
                 Loop
                 s2.Close()
 
-                ' snap or current stays Nothing when its file has no #1# or #9# line. Except then
-                ' throws, and the empty Catch leaves the host unflagged.
+                ' snap and current start empty for each host, so a file with no #1# or #9# line
+                ' is compared as empty.
                 Try
                     ' Except is a set difference over whole trimmed lines, field 1 included, and
                     ' drops duplicates. queryF holds snapshot lines missing from the collection
@@ -105,9 +106,8 @@ Partial Public Class Form1
                     Dim queryF = current.Except(snap)
                     Dim querys = snap.Except(current)
 
-                    ' A host is flagged only when its snapshot holds a line the collection file
-                    ' lacks. Lines present only in the collection file do not flag it here.
-                    For Each item9 As String In queryF
+                    ' A host is flagged when either file holds a line the other lacks.
+                    For Each item9 As String In queryF.Concat(querys)
                         flag = True
                     Next
 
@@ -149,8 +149,8 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub ShowConfigDiff(Hostname As String)
 
-        Dim snap() As String
-        Dim current() As String
+        Dim snap() As String = {}
+        Dim current() As String = {}
 
         Dim linetext As String
         Dim flag As Boolean
@@ -216,8 +216,7 @@ Partial Public Class Form1
             Loop
             s2.Close()
 
-            ' There is no Try here, so both files need at least one #1# or #9# line, because
-            ' Except throws on a Nothing array.
+            ' Both arrays start empty, so a file with no #1# or #9# line compares as empty.
             Dim queryF = current.Except(snap)
             Dim querys = snap.Except(current)
 
@@ -287,8 +286,8 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub ShowConfigDiff_old(Hostname As String)
 
-        Dim snap() As String
-        Dim current() As String
+        Dim snap() As String = {}
+        Dim current() As String = {}
 
         Dim linetext As String
         Dim flag As Boolean
@@ -536,7 +535,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Builds lv4 in four passes: distinct program names from #9# field 2, installs per program,
-    ''' limits from Liclimit.txt, then excess over limit.
+    ''' limits from Liclimit.txt, then excess over limit. This runs on the worker's thread, so the
+    ''' form's controls are changed through Invoke.
     ''' </summary>
     Private Sub BgSoft_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BgSoft.DoWork
 
@@ -554,12 +554,14 @@ Partial Public Class Form1
             TotalSoftinstalls = TotalSoftinstalls + 1
 
         Next
-        ProgressBar1.Value = 0
-        ProgressBar1.Maximum = TotalSoftinstalls
+        Invoke(New MethodInvoker(Sub()
+                                     ProgressBar1.Value = 0
+                                     ProgressBar1.Maximum = TotalSoftinstalls
 
 
-        lv4.Items.Clear()
-        lblInfo.Text = "Software accounting : Pass 1/4"
+                                     lv4.Items.Clear()
+                                     lblInfo.Text = "Software accounting : Pass 1/4"
+                                 End Sub))
         Try
             For Each fi In aryFi
 
@@ -597,7 +599,7 @@ Partial Public Class Form1
                                     ' list. Limit and excess start as "-", so pass 4 skips rows
                                     ' with no stored limit. The host list starts as " ", which
                                     ' lv4_SelectedIndexChanged treats as empty.
-                                    lv4.Items.Add(New ListViewItem(New String() {txtLine(2), "0", "-", "-", " "}))
+                                    Invoke(New MethodInvoker(Sub() lv4.Items.Add(New ListViewItem(New String() {txtLine(2), "0", "-", "-", " "}))))
 
                                 End If
 
@@ -607,16 +609,18 @@ Partial Public Class Form1
 
                     Loop
                     s.Close()
-                    ProgressBar1.Value = ProgressBar1.Value + 1
+                    Invoke(New MethodInvoker(Sub() ProgressBar1.Value = ProgressBar1.Value + 1))
 
                 End If
 
             Next
 
-            lblTotalSoftwares.Text = lv4.Items.Count.ToString
-            ProgressBar1.Value = 0
-            lblInfo.Text = "Software accounting : Pass 2/4"
-            ProgressBar1.Maximum = lv4.Items.Count + 2
+            Invoke(New MethodInvoker(Sub()
+                                         lblTotalSoftwares.Text = lv4.Items.Count.ToString
+                                         ProgressBar1.Value = 0
+                                         lblInfo.Text = "Software accounting : Pass 2/4"
+                                         ProgressBar1.Maximum = lv4.Items.Count + 2
+                                     End Sub))
             For Each row As ListViewItem In lv4.Items
                 Dim soft As String = row.Text
                 Dim newCount As Integer = 0
@@ -646,8 +650,10 @@ Partial Public Class Form1
                                         ' The count column holds text, and adding 0 converts it to
                                         ' a number.
                                         newCount = row.SubItems(1).Text + 0
-                                        row.SubItems(1).Text = newCount + 1
-                                        row.SubItems(4).Text = row.SubItems(4).Text & " " & UCase(Path.GetFileNameWithoutExtension(fi.ToString()))
+                                        Invoke(New MethodInvoker(Sub()
+                                                                     row.SubItems(1).Text = newCount + 1
+                                                                     row.SubItems(4).Text = row.SubItems(4).Text & " " & UCase(Path.GetFileNameWithoutExtension(fi.ToString()))
+                                                                 End Sub))
                                         ' Exit Do counts a host at most once per program, even
                                         ' when its file lists that program on several #9# lines.
                                         Exit Do
@@ -662,14 +668,14 @@ Partial Public Class Form1
 
                     End If
                 Next
-                ProgressBar1.Value = ProgressBar1.Value + 1
+                Invoke(New MethodInvoker(Sub() ProgressBar1.Value = ProgressBar1.Value + 1))
             Next
 
             Dim filhe As String
             filhe = AppPath + "\Liclimit.txt"
 
             If File.Exists(filhe) Then
-                lblInfo.Text = "Software accounting : Pass 3/4"
+                Invoke(New MethodInvoker(Sub() lblInfo.Text = "Software accounting : Pass 3/4"))
                 Dim line As String
                 Dim s4 As System.IO.StreamReader
                 s4 = New System.IO.StreamReader(filhe)
@@ -688,7 +694,7 @@ Partial Public Class Form1
                         ' Button1_Click wins. Names match exactly and case-sensitively.
                         If String.Compare(txtLine(0), row.Text) = 0 And IsNumeric(txtLine(1)) Then
 
-                            row.SubItems(2).Text = txtLine(1)
+                            Invoke(New MethodInvoker(Sub() row.SubItems(2).Text = txtLine(1)))
 
                         End If
                     Next
@@ -696,7 +702,7 @@ Partial Public Class Form1
                 s4.Close()
             End If
 
-            lblInfo.Text = "Software accounting : Pass 4/4"
+            Invoke(New MethodInvoker(Sub() lblInfo.Text = "Software accounting : Pass 4/4"))
             Dim k2 As Integer = 0
             Dim over As Integer = 0
             For Each row As ListViewItem In lv4.Items
@@ -711,7 +717,7 @@ Partial Public Class Form1
                     ' shows 2 and counts; 10 against 10 shows 0 and does not count; 8 leaves "-".
                     If fou >= liimit Then
 
-                        row.SubItems(3).Text = fou - liimit
+                        Invoke(New MethodInvoker(Sub() row.SubItems(3).Text = fou - liimit))
                         If k2 > 0 Then
                             over = over + 1
                         End If
@@ -721,12 +727,15 @@ Partial Public Class Form1
 
             Next
 
-            lblOutofLimit.Text = over
-            ProgressBar1.Value = 0
-            lblInfo.Text = "Software accounting : Done."
+            Invoke(New MethodInvoker(Sub()
+                                         lblOutofLimit.Text = over
+                                         ProgressBar1.Value = 0
+                                         lblInfo.Text = "Software accounting : Done."
+                                     End Sub))
 
         Catch ex As Exception
-
+            ' A run that fails part way says so, instead of leaving a pass's name shown.
+            Invoke(New MethodInvoker(Sub() lblInfo.Text = "Software accounting : Error. " & ex.Message))
         End Try
     End Sub
 
@@ -825,10 +834,9 @@ Partial Public Class Form1
 
         Dim Search = txtSelectedSoftware.Text
         For Each line In File.ReadAllLines(filhe)
-            ' Removal matches a case-sensitive substring anywhere in the line. "Office" also
-            ' removes "LibreOffice,3" and any line whose limit contains that text. lv4 keeps its
-            ' old limit until the next accounting run.
-            If Not line.Contains(Search) Then
+            ' Removal matches the name field exactly and case-sensitively, as accounting reads it.
+            ' lv4 keeps its old limit until the next accounting run.
+            If line.Split(","c)(0) <> Search Then
                 linesToKeep.Add(line)
 
             End If

@@ -359,6 +359,8 @@ Partial Public Class Form1
                 Dim readFilePrint As New StreamReader(strDataFile)
                 While readFilePrint.Peek <> -1
                     Dim strDataSplit() As String = readFilePrint.ReadLine.Trim.Split(","c)
+                    ' A line with fewer than four fields is padded with empty ones.
+                    If strDataSplit.Length < 4 Then ReDim Preserve strDataSplit(3)
 
                     If String.Compare(strDataSplit(0), selectedGroup) = 0 Then
                         Dim str1 As String = strDataSplit(1)
@@ -456,9 +458,8 @@ Partial Public Class Form1
         If Not File.Exists(licDb) Then Exit Sub
 
         For Each line In File.ReadAllLines(licDb)
-            ' The match is by substring over the whole line. Removing "Office" also drops "Office
-            ' Tools,5", and any line whose limit contains the typed text.
-            If Not line.Contains(licensestr) Then
+            ' The match is on the name field, exactly and case-sensitively, as accounting reads it.
+            If line.Split(","c)(0) <> licensestr Then
                 linesToKeep.Add(line)
             End If
         Next
@@ -631,8 +632,8 @@ Partial Public Class Form1
         str = String.Empty
         For Each itm In lstview.Items
             For Each lvsi In itm.SubItems
-                ' Cell text is written as it stands, without quoting.
-                str += String.Format("{0},", lvsi.Text)
+                ' Cell text that holds a comma or a quote is quoted, with its quotes doubled.
+                str += String.Format("{0},", If(lvsi.Text.Contains(",") Or lvsi.Text.Contains(""""), """" & lvsi.Text.Replace("""", """""") & """", lvsi.Text))
             Next
             sb.AppendLine(str.Substring(0, str.Length - 1))
             str = String.Empty

@@ -68,24 +68,26 @@ Partial Public Class Form1
                     ' field equals the column header fill that cell, and a later matching line
                     ' overwrites an earlier one.
                     For i As Integer = 0 To lvReport.Columns.Count - 1
-                        Dim t As New IO.StreamReader(filepath)
+                        Using t As New IO.StreamReader(filepath)
 
-                        Do While t.Peek <> -1
-                            bufferstring1 = t.ReadLine.Trim
-                            bufferstring = bufferstring1.Split(CChar(","))
+                            Do While t.Peek <> -1
+                                bufferstring1 = t.ReadLine.Trim
+                                bufferstring = bufferstring1.Split(CChar(","))
+                                ' A line with fewer than four fields is padded with empty ones.
+                                If bufferstring.Length < 4 Then ReDim Preserve bufferstring(3)
 
-                            If (String.Compare(bufferstring(0), CStr("#1#")) = 0 Or String.Compare(bufferstring(0), CStr("#7#")) = 0) Then
-                                If (bufferstring(2) = lvReport.Columns(i).Text) Then
-                                    ' Column 0 is the item's own text, not a subitem.
-                                    If (i = 0) Then
-                                        lvReport.Items(index).Text = bufferstring(3)
-                                    Else
-                                        lvReport.Items(index).SubItems(i).Text = bufferstring(3)
+                                If (String.Compare(bufferstring(0), CStr("#1#")) = 0 Or String.Compare(bufferstring(0), CStr("#7#")) = 0) Then
+                                    If (bufferstring(2) = lvReport.Columns(i).Text) Then
+                                        ' Column 0 is the item's own text, not a subitem.
+                                        If (i = 0) Then
+                                            lvReport.Items(index).Text = bufferstring(3)
+                                        Else
+                                            lvReport.Items(index).SubItems(i).Text = bufferstring(3)
+                                        End If
                                     End If
                                 End If
-                            End If
-                        Loop
-                        t.Close()
+                            Loop
+                        End Using
                     Next
                 End If
                 ' Advanced even when the file has vanished, so later files stay on their own rows.
@@ -199,6 +201,8 @@ Partial Public Class Form1
                         If (Not temptext.Contains("#HEAD#")) And (Not temptext.Contains("#SUBHEAD#")) Then
                             If LCase(temptext).Contains(LCase(txtSearchbox.Text)) Then
                                 temptext1 = temptext.Split(CChar(","))
+                                ' A line with fewer than four fields is padded with empty ones.
+                                If temptext1.Length < 4 Then ReDim Preserve temptext1(3)
                                 Dim s1 As String = hostname
                                 Dim s2 As String = temptext1(2)
                                 Dim s3 As String = temptext1(3)

@@ -22,7 +22,7 @@ Public Module Registry
         Return DirectCast(GetValue(server, root, keyPath, valueName, "GetExpandedStringValue", DefaultValue, successful), String)
     End Function
 
-    Public Function GetMultiString(server As String, root As HKey, keyPath As String, valueName As String, ByRef successful As Boolean, Optional DefaultValue As String = Nothing) As String()
+    Public Function GetMultiString(server As String, root As HKey, keyPath As String, valueName As String, ByRef successful As Boolean, Optional DefaultValue As String() = Nothing) As String()
         Return DirectCast(GetValue(server, root, keyPath, valueName, "GetMultiStringValue", DefaultValue, successful), String())
     End Function
 

@@ -8,26 +8,39 @@ Public Class frmEnumnet
         t.Start()
     End Sub
     Sub GetWorkgroups()
-        Me.ToolStripStatusLabel1.Text = "Enumerating workgroups/domains.."
-        Me.Cursor = Cursors.WaitCursor
-        Me.lv1.Items.Clear()
-        ' Disabled until the loop finishes so another click cannot start a second enumeration that
-        ' clears the list mid-run.
-        Me.Button1.Enabled = False
-        Dim myDirectory As New DirectoryServices.DirectoryEntry
-        ' The bare WinNT: path lists the visible workgroups and domains; only children of schema
-        ' class Domain are added.
-        myDirectory.Path = "WinNT:"
-        For Each myChild As DirectoryServices.DirectoryEntry In myDirectory.Children
-            If myChild.SchemaClassName = "Domain" Then
-                Me.lv1.Items.Add(myChild.Name)
-            End If
-            ' Always dispose of the DirectoryEntry objects that you created. (Children contains DirectoryEntry objects).
-            myChild.Dispose()
-        Next
-        Me.ToolStripStatusLabel1.Text = ""
-        Me.Cursor = Cursors.Default
-        Me.Button1.Enabled = True
+        ' This runs on its own thread, so the dialog's controls are changed through Invoke.
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Me.ToolStripStatusLabel1.Text = "Enumerating workgroups/domains.."
+                                        Me.Cursor = Cursors.WaitCursor
+                                        Me.lv1.Items.Clear()
+                                        ' Disabled until the loop finishes so another click cannot start a second
+                                        ' enumeration that clears the list mid-run.
+                                        Me.Button1.Enabled = False
+                                    End Sub))
+        Dim status As String = ""
+        Try
+            Using myDirectory As New DirectoryServices.DirectoryEntry
+                ' The bare WinNT: path lists the visible workgroups and domains; only children of
+                ' schema class Domain are added.
+                myDirectory.Path = "WinNT:"
+                For Each myChild As DirectoryServices.DirectoryEntry In myDirectory.Children
+                    If myChild.SchemaClassName = "Domain" Then
+                        Dim name As String = myChild.Name
+                        Me.Invoke(New MethodInvoker(Sub() Me.lv1.Items.Add(name)))
+                    End If
+                    ' Always dispose of the DirectoryEntry objects that you created. (Children contains DirectoryEntry objects).
+                    myChild.Dispose()
+                Next
+            End Using
+        Catch ex As Exception
+            ' A failed enumeration is shown in the status bar, and the button is enabled again.
+            status = ex.Message
+        End Try
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Me.ToolStripStatusLabel1.Text = status
+                                        Me.Cursor = Cursors.Default
+                                        Me.Button1.Enabled = True
+                                    End Sub))
     End Sub
     Private Sub frmEnumnet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.lv1.Items.Clear()
@@ -74,6 +87,7 @@ Public Class frmEnumnet
                 myChild.Dispose()
             Next
         Next
+        mydomain.Dispose()
         Me.Cursor = Cursors.Default
         Me.ToolStripStatusLabel1.Text = "Done.."
         Form1.lblInfo.Text = "Loaded " & myComputerCount & " host(s)"

@@ -29,8 +29,13 @@ Public Class frmIPRange
         Dim theaddress As String()
         Dim thecount As Integer
 
-        Dim startIPaddress As IPAddress = IPAddress.Parse(Me.txtStartIP.Text)
-        Dim endIPaddress As IPAddress = IPAddress.Parse(Me.txtEndIP.Text)
+        Dim startIPaddress As IPAddress = Nothing
+        Dim endIPaddress As IPAddress = Nothing
+        ' A range needs two valid addresses; otherwise nothing is added.
+        If Not IPAddress.TryParse(Me.txtStartIP.Text, startIPaddress) OrElse Not IPAddress.TryParse(Me.txtEndIP.Text, endIPaddress) Then
+            MessageBox.Show("Invalid IP address.")
+            Exit Sub
+        End If
 
         Dim startIPaddress_value As Byte() = startIPaddress.GetAddressBytes()
         Array.Reverse(startIPaddress_value)
@@ -45,9 +50,10 @@ Public Class frmIPRange
 
         ' The range includes both ends. If the start is above the end, the loop never runs and the
         ' count stays 0.
-        For currentIP As UInt32 = startIP To endIP
+        ' A Long counter, so a range ending at 255.255.255.255 does not overflow it.
+        For currentIP As Long = startIP To endIP
 
-            Dim currentIPaddress_value As Byte() = BitConverter.GetBytes(currentIP)
+            Dim currentIPaddress_value As Byte() = BitConverter.GetBytes(CUInt(currentIP))
             Array.Reverse(currentIPaddress_value)
             Dim currentIPaddress As New IPAddress(currentIPaddress_value)
 
@@ -105,11 +111,11 @@ Public Class frmIPRange
             Next
 
             Stream.Close()
-            ' If an exception occurs, the dialog stays open and nothing is reported.
+            ' If an exception occurs, the dialog stays open and the error is shown.
             Me.Close()
 
         Catch ex As Exception
-
+            MessageBox.Show("Error saving IP ranges. " & ex.Message)
         End Try
     End Sub
 

@@ -20,23 +20,23 @@ Public Class frmSettings
 
             Dim AltCredsFilePath As String = Form1.AppPath & "\Altcreads.txt"
             ' The writer replaces the whole file, so an empty list leaves an empty file.
-            Dim sw As New IO.StreamWriter(AltCredsFilePath)
-            Dim data As String = ""
-            For i As Integer = 0 To lvAltCreds.Items.Count - 1
-                If lvAltCreds.Items(i).Checked Then
-                    ' One record per list row: "1" or "0" for the check box, then username, then
-                    ' the password held in Tag, joined by "|". A "|" inside a username or password
-                    ' adds extra fields to the record.
-                    data = "1" & "|" & lvAltCreds.Items(i).Text & "|" & lvAltCreds.Items(i).Tag
-                Else
-                    data = "0" & "|" & lvAltCreds.Items(i).Text & "|" & lvAltCreds.Items(i).Tag
-                End If
+            Using sw As New IO.StreamWriter(AltCredsFilePath)
+                Dim data As String = ""
+                For i As Integer = 0 To lvAltCreds.Items.Count - 1
+                    If lvAltCreds.Items(i).Checked Then
+                        ' One record per list row: "1" or "0" for the check box, then username, then
+                        ' the password held in Tag, joined by "|". A "|" inside a username or password
+                        ' adds extra fields to the record.
+                        data = "1" & "|" & lvAltCreds.Items(i).Text & "|" & lvAltCreds.Items(i).Tag
+                    Else
+                        data = "0" & "|" & lvAltCreds.Items(i).Text & "|" & lvAltCreds.Items(i).Tag
+                    End If
 
-                ' Each record is encrypted on its own and written as one line.
-                data = Crypto.Encrypt(data, "ENCRYPTION_KEY_PLACEHOLDER")
-                sw.WriteLine(data)
-            Next
-            sw.Close()
+                    ' Each record is encrypted on its own and written as one line.
+                    data = Crypto.Encrypt(data, "ENCRYPTION_KEY_PLACEHOLDER")
+                    sw.WriteLine(data)
+                Next
+            End Using
 
         Catch ex As Exception
             ' After this message, settings are still saved and the dialog still closes.

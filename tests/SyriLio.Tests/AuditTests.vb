@@ -2,7 +2,8 @@ Imports System.IO
 
 ''' <summary>
 ''' Two WMI host stand-ins on loopback, started once: PC01 on 127.0.0.12 takes the logon
-''' identity, PC02 on 127.0.0.13 only the account auditor/secret. Nothing listens on 127.0.0.14.
+''' identity, PC02 on 127.0.0.13 only the account auditor/secret, and its video controller reports
+''' no driver date. Nothing listens on 127.0.0.14.
 ''' </summary>
 Friend Module WmiHosts
     Public Const Open As String = "127.0.0.12"
@@ -14,7 +15,7 @@ Friend Module WmiHosts
         If started Then Return
         Dim sample As String = File.ReadAllText(AppFiles.InFolder("wmi-sample.txt"))
         File.WriteAllText(AppFiles.InFolder("wmi-pc01.txt"), sample)
-        File.WriteAllText(AppFiles.InFolder("wmi-pc02.txt"), sample.Replace("Name=PC01", "Name=PC02") & vbLf & "[account]" & vbLf & "User=auditor" & vbLf & "Password=secret" & vbLf)
+        File.WriteAllText(AppFiles.InFolder("wmi-pc02.txt"), sample.Replace("Name=PC01", "Name=PC02").Replace("DriverDate=", "#DriverDate=") & vbLf & "[account]" & vbLf & "User=auditor" & vbLf & "Password=secret" & vbLf)
         Call New WmiHost.HostServer(Open, AppFiles.InFolder("wmi-pc01.txt")).Start()
         Call New WmiHost.HostServer(Guarded, AppFiles.InFolder("wmi-pc02.txt")).Start()
         started = True
@@ -80,6 +81,7 @@ Public Class AuditTests
         Next
         Assert.Contains("#1#,Operating system information,Product Key,BCDFG-HJKMP-QRTVW-XY234-6789B", pc01)
         Assert.Contains("#1#,Hardware Summary,Physical memory,8192 MB", pc01)
+        Assert.Contains("#3#,Core Details,L2 Cache Size,1024 KB", pc01)
         Assert.Contains("#1#,Hardware Summary,Network adapter , Intel(R) Ethernet Connection (2) I219-LM", pc01)
         Assert.Contains("#7#,Network Information,IP Address,127.0.0.2", pc01)
         Assert.Contains("#9#,Installed Softwares (32bit),Text Editor,8.5", pc01)
@@ -98,6 +100,17 @@ Public Class AuditTests
         Dim main = Ui.MainForm()
         WmiHosts.EnsureStarted()
         AppFiles.Reset()
+        SyriLio.My.MySettings.Default.UseAltCredentials = True
+        File.WriteAllLines(AppFiles.InFolder("Altcreads.txt"), {"not a credential record"})
+        Try
+            WmiHosts.QuickAdd(main, WmiHosts.Guarded)
+            Ui.Run(Sub() main.PerformAuditToolStripMenuItem.PerformClick(), Function(d) DialogResult.Yes)
+            WmiHosts.WaitForAuditEnd(main)
+        Finally
+            SyriLio.My.MySettings.Default.UseAltCredentials = False
+        End Try
+        Assert.StartsWith("Finished:Error. ", WmiHosts.AuditRows(main)(WmiHosts.Guarded))
+
         File.WriteAllLines(AppFiles.InFolder("Altcreads.txt"), {
             SyriLio.Crypto.Encrypt("0|auditor|wrong", "ENCRYPTION_KEY_PLACEHOLDER"),
             SyriLio.Crypto.Encrypt("1|auditor|secret", "ENCRYPTION_KEY_PLACEHOLDER")})
@@ -153,6 +166,32 @@ Public Class AuditTests
         Assert.Equal({WmiHosts.Open}, WmiHosts.AuditRows(main).Keys)
         Assert.Equal("Finished:Audit Complete", WmiHosts.AuditRows(main)(WmiHosts.Open))
         File.Delete(AppFiles.InFolder("IpRanges.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub ARangeWithABadAddressOrThatCannotBeSavedIsReported()
+        Ui.MainForm()
+        Dim ranges As SyriLio.frmIPRange = Nothing
+        Dim saved As String = AppFiles.InFolder("IpRanges.txt")
+        File.Delete(saved)
+        Directory.CreateDirectory(saved)
+        Try
+            Dim told = Ui.Run(Sub()
+                                  ranges = New SyriLio.frmIPRange()
+                                  ranges.txtStartIP.Text = ""
+                                  ranges.txtEndIP.Text = "127.0.0.5"
+                                  AppFiles.Raise(ranges.cmdAdd, "OnClick", EventArgs.Empty)
+                                  ranges.txtStartIP.Text = "127.0.0.1"
+                                  AppFiles.Raise(ranges.cmdAdd, "OnClick", EventArgs.Empty)
+                                  AppFiles.Raise(ranges.cmdSave, "OnClick", EventArgs.Empty)
+                              End Sub)
+            Assert.Equal("Invalid IP address.", told(0))
+            Assert.StartsWith("Error saving IP ranges.", told(1))
+            Assert.Equal(2, told.Count)
+            Ui.Run(Sub() Assert.Equal({"127.0.0.1"}, ranges.LvIpList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
+        Finally
+            Directory.Delete(saved)
+        End Try
     End Sub
 
     <Fact>

@@ -104,7 +104,7 @@ Public Class HostTests
         AppFiles.Reset()
         AppFiles.WriteAudit("PC01", "Office,1.0")
         AppFiles.WriteAudit("PC02", "Office,2.0")
-        AppFiles.WriteAudit("PC03", "Editor,3.0")
+        AppFiles.WriteAudit("PC03", "Editor,3.0", "Office" & vbCrLf & "Suite,1.0")
         Ui.Run(Sub()
                    main.lvSearch.Items.Clear()
                    main.txtSearchbox.Text = ""
@@ -114,9 +114,9 @@ Public Class HostTests
                End Sub)
         Ui.RunWorker(main.BgSearch, Sub() main.cmdSearch.PerformClick())
         Ui.Run(Sub()
-                   Assert.Equal("2 of 3 audit files contains the search string", main.lvSearch.Columns(0).Text)
+                   Assert.Equal("3 of 3 audit files contains the search string", main.lvSearch.Columns(0).Text)
                    Dim rows = main.lvSearch.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & ":" & i.Text & "=" & i.SubItems(1).Text)
-                   Assert.Equal({"PC01:Office=1.0", "PC02:Office=2.0"}, rows.OrderBy(Function(r) r))
+                   Assert.Equal({"PC01:Office=1.0", "PC02:Office=2.0", "PC03:Office="}, rows.OrderBy(Function(r) r))
                End Sub)
     End Sub
 End Class

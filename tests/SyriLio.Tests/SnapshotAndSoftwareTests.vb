@@ -40,12 +40,44 @@ Public Class SnapshotTests
                    Assert.Equal(2, main.Tv1.Nodes(0).Nodes.Count)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub VerifyFlagsAnAddedProgramAndAnAuditFileLeftWithNoSummaryOrSoftware()
+        Dim main = Ui.MainForm()
+        AppFiles.Reset()
+        AppFiles.WriteAudit("PC01", "Office,1.0")
+        AppFiles.WriteAudit("PC02", "Editor,2.0")
+        Ui.Run(Sub() main.SnapShotAllHosts(), Function(d) DialogResult.Yes)
+        AppFiles.WriteAudit("PC01", "Office,1.0", "Editor,2.0")
+        File.WriteAllText(AppFiles.InFolder("collectionDB/PC02.txt"), "#2#HEAD#,System Hardware")
+        Ui.Run(Sub()
+                   main.ToolbTverifysnap.PerformClick()
+                   Dim changed = main.Tv1.Nodes(0).Nodes.Cast(Of TreeNode).ToDictionary(Function(n) n.Text)
+                   Assert.Equal({"PC01", "PC02"}, changed.Keys.OrderBy(Function(h) h))
+                   Dim rows = Function() main.lv3.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & ":" & i.Text & "=" & i.SubItems(1).Text).ToArray()
+                   main.Tv1.SelectedNode = changed("PC01")
+                   Assert.Equal({"Current Configuration - PC01:Editor=2.0"}, rows())
+                   main.Tv1.SelectedNode = changed("PC02")
+                   Assert.Contains("Snapshot Configuration - PC02:Editor=2.0", rows())
+                   Assert.DoesNotContain(rows(), Function(r) r.StartsWith("Current"))
+               End Sub)
+    End Sub
 End Class
 
 Public Class SoftwareTests
+    ''' <summary>
+    ''' Runs accounting as the menu does, with cross-thread use of a control throwing meanwhile, as
+    ''' under a debugger.
+    ''' </summary>
     Private Shared Sub RunAccounting(ByVal main As SyriLio.Form1)
-        Ui.RunWorker(main.BgSoft, Sub() main.EnumerateSoftwareInstallationsToolStripMenuItem1.PerformClick(), Function(d) DialogResult.Yes)
-        Ui.WaitFor(Function() main.lblInfo.Text = "Software accounting : Done.")
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Ui.Run(Sub() main.EnumerateSoftwareInstallationsToolStripMenuItem1.PerformClick(), Function(d) DialogResult.Yes)
+            Ui.WaitFor(Function() Not main.BgSoft.IsBusy)
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
+        Ui.Run(Sub() Assert.Equal("Software accounting : Done.", main.lblInfo.Text))
     End Sub
 
     Private Shared Function Rows(ByVal list As ListView) As String()
@@ -106,9 +138,10 @@ Public Class SoftwareTests
                    Assert.Equal("1", main.lblOutofLimit.Text)
                    main.txtSelectedSoftware.Text = "Editor"
                End Sub)
+        File.AppendAllLines(limits, {"TextEditor,4"})
         told = Ui.Run(Sub() main.Button2.PerformClick())
         Assert.Equal({"Removed"}, told)
-        Assert.Empty(File.ReadAllLines(limits))
+        Assert.Equal({"TextEditor,4"}, File.ReadAllLines(limits))
     End Sub
 
     <Fact>
