@@ -95,25 +95,11 @@ Public Class AuditTests
         Assert.Contains("Total audit failure = 2", log)
     End Sub
 
-    <Fact>
-    Public Sub AuditsWithTheCheckedAlternateCredential()
-        Dim main = Ui.MainForm()
-        WmiHosts.EnsureStarted()
-        AppFiles.Reset()
-        SyriLio.My.MySettings.Default.UseAltCredentials = True
-        File.WriteAllLines(AppFiles.InFolder("Altcreads.txt"), {"not a credential record"})
-        Try
-            WmiHosts.QuickAdd(main, WmiHosts.Guarded)
-            Ui.Run(Sub() main.PerformAuditToolStripMenuItem.PerformClick(), Function(d) DialogResult.Yes)
-            WmiHosts.WaitForAuditEnd(main)
-        Finally
-            SyriLio.My.MySettings.Default.UseAltCredentials = False
-        End Try
-        Assert.StartsWith("Finished:Error. ", WmiHosts.AuditRows(main)(WmiHosts.Guarded))
-
-        File.WriteAllLines(AppFiles.InFolder("Altcreads.txt"), {
-            SyriLio.Crypto.Encrypt("0|auditor|wrong", "ENCRYPTION_KEY_PLACEHOLDER"),
-            SyriLio.Crypto.Encrypt("1|auditor|secret", "ENCRYPTION_KEY_PLACEHOLDER")})
+    ''' <summary>
+    ''' Audits PC02 with alternate credentials on and the credential file holding the given lines.
+    ''' </summary>
+    Private Shared Sub AuditGuardedWithCredentials(ByVal main As SyriLio.Form1, ParamArray lines() As String)
+        File.WriteAllLines(AppFiles.InFolder("Altcreads.txt"), lines)
         SyriLio.My.MySettings.Default.UseAltCredentials = True
         Try
             WmiHosts.QuickAdd(main, WmiHosts.Guarded)
@@ -123,6 +109,19 @@ Public Class AuditTests
             SyriLio.My.MySettings.Default.UseAltCredentials = False
             File.Delete(AppFiles.InFolder("Altcreads.txt"))
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub AuditsWithTheCheckedAlternateCredential()
+        Dim main = Ui.MainForm()
+        WmiHosts.EnsureStarted()
+        AppFiles.Reset()
+        AuditGuardedWithCredentials(main, "not a credential record")
+        Assert.StartsWith("Finished:Error. ", WmiHosts.AuditRows(main)(WmiHosts.Guarded))
+
+        AuditGuardedWithCredentials(main,
+            SyriLio.Crypto.Encrypt("0|auditor|wrong", "ENCRYPTION_KEY_PLACEHOLDER"),
+            SyriLio.Crypto.Encrypt("1|auditor|secret", "ENCRYPTION_KEY_PLACEHOLDER"))
         Assert.Equal("Finished:Audit Complete", WmiHosts.AuditRows(main)(WmiHosts.Guarded))
         Assert.Contains("#1#,Operating system information,Product Key,BCDFG-HJKMP-QRTVW-XY234-6789B", WmiHosts.Audited("PC02"))
     End Sub
