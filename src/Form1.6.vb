@@ -871,10 +871,10 @@ Partial Public Class Form1
         ' user closes it.
         Try
             AppActivate(Me.Text)
-            ' 13 is the Enter virtual key, and flag 2 marks key up. The keys are sent after the delay
-            ' even if the box is already closed, so Enter then reaches whatever has focus.
-            keybd_event(13, 0, 0, 0)   'key down
-            keybd_event(13, 0, 2, 0)   'key up
+            ' The keys are sent after the delay even if the box is already closed, so Enter then
+            ' reaches whatever has focus.
+            keybd_event(VK_RETURN, 0, KEYEVENTF_KEYDOWN, 0)
+            keybd_event(VK_RETURN, 0, KEYEVENTF_KEYUP, 0)
         Catch ex As Exception
         End Try
     End Sub
