@@ -738,7 +738,7 @@ determineArch:
                     objStdRegProv3 = New ManagementClass("stdRegProv")
                     objStdRegProv3.Scope = objWMIServices
                     Dim objMethodParams3 As ManagementBaseObject = objStdRegProv3.GetMethodParameters("EnumKey")
-                    objMethodParams3.SetPropertyValue("hDefKey", CLng("&H" & Hex(HKEY_LOCAL_MACHINE)))
+                    objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                     objMethodParams3.SetPropertyValue("sSubKeyName", regPath)
 
                     Dim objWMIComputers3 As ManagementBaseObject = objStdRegProv3.InvokeMethod("EnumKey", objMethodParams3, Nothing)
@@ -750,7 +750,7 @@ determineArch:
                     For Each sSoftwares In strSubkeys3
 
                         objMethodParams3 = objStdRegProv3.GetMethodParameters("GetStringValue")
-                        objMethodParams3.SetPropertyValue("hDefKey", CLng("&H" & Hex(HKEY_LOCAL_MACHINE)))
+                        objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                         objMethodParams3.SetPropertyValue("sSubKeyName", regPath & sSoftwares)
                         objMethodParams3.SetPropertyValue("sValueName", "DisplayName")
                         objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
@@ -760,7 +760,7 @@ determineArch:
                         If Not strTemp = "" Then usString = Trim(strTemp)
 
                         objMethodParams3 = objStdRegProv3.GetMethodParameters("GetStringValue")
-                        objMethodParams3.SetPropertyValue("hDefKey", CLng("&H" & Hex(HKEY_LOCAL_MACHINE)))
+                        objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                         objMethodParams3.SetPropertyValue("sSubKeyName", regPath & sSoftwares)
                         objMethodParams3.SetPropertyValue("sValueName", "DisplayVersion")
                         objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
@@ -803,7 +803,7 @@ determineArch:
                         objStdRegProv3 = New ManagementClass("stdRegProv")
                         objStdRegProv3.Scope = objWMIServices
                         objMethodParams3 = objStdRegProv3.GetMethodParameters("EnumKey")
-                        objMethodParams3.SetPropertyValue("hDefKey", CLng("&H" & Hex(HKEY_LOCAL_MACHINE)))
+                        objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                         objMethodParams3.SetPropertyValue("sSubKeyName", regPath)
 
                         objWMIComputers3 = objStdRegProv3.InvokeMethod("EnumKey", objMethodParams3, Nothing)
@@ -812,7 +812,7 @@ determineArch:
                         For Each sSoftwares In strSubkeysSSS
 
                             objMethodParams3 = objStdRegProv3.GetMethodParameters("GetStringValue")
-                            objMethodParams3.SetPropertyValue("hDefKey", CLng("&H" & Hex(HKEY_LOCAL_MACHINE)))
+                            objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                             objMethodParams3.SetPropertyValue("sSubKeyName", regPath & sSoftwares)
                             objMethodParams3.SetPropertyValue("sValueName", "DisplayName")
                             objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
@@ -820,7 +820,7 @@ determineArch:
                             If Not strTemp = "" Then usString = Trim(strTemp)
 
                             objMethodParams3 = objStdRegProv3.GetMethodParameters("GetStringValue")
-                            objMethodParams3.SetPropertyValue("hDefKey", CLng("&H" & Hex(HKEY_LOCAL_MACHINE)))
+                            objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                             objMethodParams3.SetPropertyValue("sSubKeyName", regPath & sSoftwares)
                             objMethodParams3.SetPropertyValue("sValueName", "DisplayVersion")
                             objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)

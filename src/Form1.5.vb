@@ -327,7 +327,7 @@ Partial Public Class Form1
         ' Get the table of groups for this column.
         Dim groupTable As Hashtable = groupTables(column)
         ' Copy the groups into an array.
-        Dim groups(0 To CInt(groupTable.Count) - 1) As ListViewGroup
+        Dim groups(0 To groupTable.Count - 1) As ListViewGroup
         ' The group headers are then sorted in the list's current sort direction.
         groupTable.Values.CopyTo(groups, 0)
 
@@ -368,7 +368,7 @@ Partial Public Class Form1
         ' Get the table of groups for this column.
         Dim groupTable As Hashtable = groupTables2(column)
         ' Copy the groups into an array.
-        Dim groups(0 To CInt(groupTable.Count) - 1) As ListViewGroup
+        Dim groups(0 To groupTable.Count - 1) As ListViewGroup
         groupTable.Values.CopyTo(groups, 0)
 
 
@@ -404,7 +404,7 @@ Partial Public Class Form1
         ' Get the table of groups for this column.
         Dim groupTable As Hashtable = groupTables3(column)
         ' Copy the groups into an array.
-        Dim groups(0 To CInt(groupTable.Count) - 1) As ListViewGroup
+        Dim groups(0 To groupTable.Count - 1) As ListViewGroup
         groupTable.Values.CopyTo(groups, 0)
 
 
@@ -454,7 +454,7 @@ Partial Public Class Form1
         ' Get the table of groups for this column.
         Dim groupTable As Hashtable = groupTables4(column)
         ' Copy the groups into an array.
-        Dim groups(0 To CInt(groupTable.Count) - 1) As ListViewGroup
+        Dim groups(0 To groupTable.Count - 1) As ListViewGroup
         groupTable.Values.CopyTo(groups, 0)
 
 

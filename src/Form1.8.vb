@@ -72,11 +72,11 @@ Partial Public Class Form1
 
                             Do While t.Peek <> -1
                                 bufferstring1 = t.ReadLine.Trim
-                                bufferstring = bufferstring1.Split(CChar(","))
+                                bufferstring = bufferstring1.Split(","c)
                                 ' A line with fewer than four fields is padded with empty ones.
                                 If bufferstring.Length < 4 Then ReDim Preserve bufferstring(3)
 
-                                If (String.Compare(bufferstring(0), CStr("#1#")) = 0 Or String.Compare(bufferstring(0), CStr("#7#")) = 0) Then
+                                If (String.Compare(bufferstring(0), "#1#") = 0 Or String.Compare(bufferstring(0), "#7#") = 0) Then
                                     If (bufferstring(2) = lvReport.Columns(i).Text) Then
                                         ' Column 0 is the item's own text, not a subitem.
                                         If (i = 0) Then
@@ -114,7 +114,7 @@ Partial Public Class Form1
         If (My.Settings.EnableSchedules = True) Then
             ' Hour(Now) is 0 to 23, so ScheduleHour must use the same 24-hour range, e.g. 14 for 2
             ' PM.
-            If CDbl((My.Settings.ScheduleHour).ToString) = CInt(Hour(Now).ToString) Then ' perform the schedule
+            If My.Settings.ScheduleHour = Hour(Now) Then ' perform the schedule
                 ' The timer ticks many times within the scheduled hour. Recording today's date
                 ' before starting limits the run to once per day.
                 If (Me.LastScheduleAudit <> Date.Today) Then
@@ -200,7 +200,7 @@ Partial Public Class Form1
                         ' anywhere in its text, including the tag and name fields.
                         If (Not temptext.Contains("#HEAD#")) And (Not temptext.Contains("#SUBHEAD#")) Then
                             If LCase(temptext).Contains(LCase(txtSearchbox.Text)) Then
-                                temptext1 = temptext.Split(CChar(","))
+                                temptext1 = temptext.Split(","c)
                                 ' A line with fewer than four fields is padded with empty ones.
                                 If temptext1.Length < 4 Then ReDim Preserve temptext1(3)
                                 Dim s1 As String = hostname
