@@ -23,7 +23,6 @@ Partial Public Class Form1
     End Sub
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim tml As New ListView
         ' This turns off the check that throws when a control is touched from a thread other than
         ' the one that created it. receiveListItem updates lv1, the labels and the progress bar
         ' directly.

@@ -33,10 +33,6 @@ Partial Public Class Form1
             RetVal = "N/A"
         Else
 
-            Dim hexdigitalProductId As String = ""
-            For i = LBound(DigitalProductID) To UBound(DigitalProductID)
-                hexdigitalProductId &= " " & Hex(DigitalProductID(i))
-            Next
             Dim sPK As New StringBuilder()
 
             Dim keyOffset As Integer = 52
@@ -45,16 +41,12 @@ Partial Public Class Form1
             Dim psMAPS() As String = {"B", "C", "D", "F", "G", "H", "J", "K", "M", "P", "Q", "R", "T", "V", "W", "X", "Y", "2", "3", "4", "6", "7", "8", "9"}
             Dim Last As Integer = 29
             Dim KeyLen As Integer = 15
-            Dim dpidx(0 To 30) As String '  LBound = 0  ,  UBound = 30
             Dim DPID(0 To 15) As String '  LBound = 0  ,  UBound = 15
             '******************************************************
-            Dim Digit As String
-            Digit = ""
             ' Copies the 16 bytes at offsets 52 to 67, so the value must hold at least 68 bytes or
             ' indexing fails. Only the first 15 copied bytes take part in the division.
             For c = keyOffset To keyEnd
                 DPID(c - keyOffset) = DigitalProductID(c)
-                Digit &= " " & Hex(DPID(c - keyOffset))
             Next
 
             ' Emits 29 characters from right to left. Positions 5, 11, 17 and 23 are dashes and
@@ -62,7 +54,6 @@ Partial Public Class Form1
             ' separated by dashes.
             For i = Last - 1 To 0 Step -1
                 If (i + 1) Mod 6 = 0 Then
-                    dpidx(i) = "-"
                     sPK.Append("-")
                 Else
                     Dim acc As Integer = 0
@@ -79,7 +70,6 @@ Partial Public Class Form1
                     Next
                     ' The remainder, 0 to 23, indexes the 24-character alphabet; for example, a
                     ' remainder of 17 gives "2".
-                    dpidx(i) = psMAPS(acc)
                     sPK.Append(psMAPS(acc))
                 End If
             Next

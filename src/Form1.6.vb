@@ -298,11 +298,9 @@ Partial Public Class Form1
 
         Dim di As New IO.DirectoryInfo(AppPath + "\collectionDB")
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.txt")
-        Dim fi As IO.FileInfo
         Dim StartupPath As String
         Dim collectionPath As String
 
-        Dim filefound As Boolean
 
 
         collectionPath = AppPath + "\collectionDB\" & Hostname & ".txt"
@@ -543,7 +541,6 @@ Partial Public Class Form1
         Dim di As New IO.DirectoryInfo(AppPath + "\collectionDB")
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.txt")
         Dim fi As IO.FileInfo
-        Dim StartupPath As String
         Dim collectionPath As String
         Dim TotalSoftinstalls As Integer
         ' Starting at 1 makes the maximum the file count plus one. Example: 10 files give 11, and
@@ -567,11 +564,9 @@ Partial Public Class Form1
 
 
                 collectionPath = AppPath + "\collectionDB\" & fi.Name
-                StartupPath = AppPath + "\SnapshotDB\" + fi.Name
 
                 If (File.Exists(collectionPath)) Then
 
-                    Dim hostname As String = UCase(Path.GetFileNameWithoutExtension(fi.ToString()))
 
                     Dim s As System.IO.StreamReader
                     s = New System.IO.StreamReader(collectionPath)
@@ -630,11 +625,9 @@ Partial Public Class Form1
 
 
                     collectionPath = AppPath + "\collectionDB\" & fi.Name
-                    StartupPath = AppPath + "\SnapshotDB\" + fi.Name
 
                     If (File.Exists(collectionPath)) Then
 
-                        Dim hostname As String = UCase(Path.GetFileNameWithoutExtension(fi.ToString()))
 
                         Dim s As System.IO.StreamReader
                         s = New System.IO.StreamReader(collectionPath)
@@ -819,7 +812,6 @@ Partial Public Class Form1
         txtSelectedSoftware.BackColor = Color.White
         txtSelectedLicLimit.BackColor = Color.White
         Dim linesToKeep As New List(Of String)
-        Dim sw As StreamWriter
         Dim line As String
         Dim filhe As String
         filhe = AppPath + "\Liclimit.txt"

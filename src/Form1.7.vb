@@ -774,12 +774,10 @@ Partial Public Class Form1
                 Else
 
                     Dim str As String = UCase(txtHostnameInput.Text)
-                    Dim n As TreeNode
                     Dim ng As TreeNode
 
 
                     ng = Tv1.Nodes(0)
-                    n = New TreeNode(Tv1.Nodes(0).Text)
 
                     Dim newN As New TreeNode(str)
                     newN.ImageIndex = 4

@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.DirectoryServices
-Imports ActiveLock3_6Net.AlDotNet
 Imports System.ComponentModel
 Imports Microsoft.Win32
 Imports System.Runtime.InteropServices
