@@ -664,14 +664,14 @@ Partial Public Class Form1
                 Invoke(New MethodInvoker(Sub() ProgressBar1.Value = ProgressBar1.Value + 1))
             Next
 
-            Dim filhe As String
-            filhe = AppPath + "\Liclimit.txt"
+            Dim fLiclimit As String
+            fLiclimit = AppPath + "\Liclimit.txt"
 
-            If File.Exists(filhe) Then
+            If File.Exists(fLiclimit) Then
                 Invoke(New MethodInvoker(Sub() lblInfo.Text = "Software accounting : Pass 3/4"))
                 Dim line As String
                 Dim s4 As System.IO.StreamReader
-                s4 = New System.IO.StreamReader(filhe)
+                s4 = New System.IO.StreamReader(fLiclimit)
 
                 Do While s4.Peek() <> -1
                     line = s4.ReadLine
@@ -701,16 +701,16 @@ Partial Public Class Form1
             For Each row As ListViewItem In lv4.Items
 
                 If IsNumeric(row.SubItems(2).Text) And IsNumeric(row.SubItems(1).Text) Then
-                    Dim fou As Integer = (row.SubItems(1).Text + 0)
-                    Dim liimit As Integer = (row.SubItems(2).Text + 0)
+                    Dim copiesFound As Integer = (row.SubItems(1).Text + 0)
+                    Dim limit As Integer = (row.SubItems(2).Text + 0)
 
-                    k2 = (fou - liimit)
+                    k2 = (copiesFound - limit)
                     ' Excess is shown only when installs reach the limit, and only rows strictly
                     ' above it count as out of limit. Example: 12 installs against a limit of 10
                     ' shows 2 and counts; 10 against 10 shows 0 and does not count; 8 leaves "-".
-                    If fou >= liimit Then
+                    If copiesFound >= limit Then
 
-                        Invoke(New MethodInvoker(Sub() row.SubItems(3).Text = fou - liimit))
+                        Invoke(New MethodInvoker(Sub() row.SubItems(3).Text = copiesFound - limit))
                         If k2 > 0 Then
                             over = over + 1
                         End If
@@ -777,14 +777,14 @@ Partial Public Class Form1
 
         Dim sw As StreamWriter
         Dim line As String
-        Dim filhe As String
-        filhe = AppPath + "\Liclimit.txt"
+        Dim fLiclimit As String
+        fLiclimit = AppPath + "\Liclimit.txt"
 
-        If File.Exists(filhe) Then
+        If File.Exists(fLiclimit) Then
 
             ' Appends a new line even when the name is already listed. A name containing a comma
             ' is split at that comma when read back.
-            sw = New StreamWriter(filhe, True)
+            sw = New StreamWriter(fLiclimit, True)
             line = txtSelectedSoftware.Text & "," & txtSelectedLicLimit.Text
             sw.WriteLine(line)
             sw.Close()
@@ -795,7 +795,7 @@ Partial Public Class Form1
 
         Else
 
-            sw = New StreamWriter(filhe)
+            sw = New StreamWriter(fLiclimit)
             line = txtSelectedSoftware.Text & "," & txtSelectedLicLimit.Text
             sw.WriteLine(line)
             sw.Close()
@@ -813,19 +813,19 @@ Partial Public Class Form1
         txtSelectedLicLimit.BackColor = Color.White
         Dim linesToKeep As New List(Of String)
         Dim line As String
-        Dim filhe As String
-        filhe = AppPath + "\Liclimit.txt"
+        Dim fLiclimit As String
+        fLiclimit = AppPath + "\Liclimit.txt"
 
         If String.IsNullOrWhiteSpace(txtSelectedSoftware.Text) Then
             Exit Sub
         End If
 
-        If Not File.Exists(filhe) Then
+        If Not File.Exists(fLiclimit) Then
             Exit Sub
         End If
 
         Dim Search = txtSelectedSoftware.Text
-        For Each line In File.ReadAllLines(filhe)
+        For Each line In File.ReadAllLines(fLiclimit)
             ' Removal matches the name field exactly and case-sensitively, as accounting reads it.
             ' lv4 keeps its old limit until the next accounting run.
             If line.Split(","c)(0) <> Search Then
@@ -834,7 +834,7 @@ Partial Public Class Form1
             End If
         Next
 
-        File.WriteAllLines(filhe, linesToKeep)
+        File.WriteAllLines(fLiclimit, linesToKeep)
 
 
         lblInfo.Text = "Removed.."
