@@ -10,8 +10,8 @@ Partial Public Class Form1
 
     Public Sub CompareSnapShotAllHosts()
 
-        Dim snap() As String
-        Dim current() As String
+        Dim currentLines() As String
+        Dim snapshotLines() As String
 
         Dim linetext As String
         Dim flag As Boolean
@@ -26,7 +26,7 @@ Partial Public Class Form1
         Dim di As New IO.DirectoryInfo(AppPath + "\collectionDB")
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.txt")
         Dim fi As IO.FileInfo
-        Dim StartupPath As String
+        Dim snapshotPath As String
         Dim collectionPath As String
 
         Tv1.Nodes.Clear()
@@ -41,15 +41,15 @@ Partial Public Class Form1
         For Each fi In aryFi
 
             collectionPath = AppPath + "\collectionDB\" + fi.Name
-            StartupPath = AppPath + "\SnapshotDB\" + fi.Name
+            snapshotPath = AppPath + "\SnapshotDB\" + fi.Name
 
-            If (File.Exists(collectionPath) And File.Exists(StartupPath)) Then
+            If (File.Exists(collectionPath) And File.Exists(snapshotPath)) Then
 
                 Dim hostname As String = UCase(Path.GetFileNameWithoutExtension(fi.ToString()))
-                snap = New String() {} : current = New String() {}
+                currentLines = New String() {} : snapshotLines = New String() {}
 
-                ' snap is filled from the collection file and current from the snapshot file.
-                ' ShowConfigDiff fills and labels its rows the same way.
+                ' currentLines is filled from the collection file and snapshotLines from the snapshot
+                ' file. ShowConfigDiff fills and labels its rows the same way.
                 Dim s As System.IO.StreamReader
                 s = New System.IO.StreamReader(collectionPath)
                 Dim i3 As Integer = 0
@@ -60,13 +60,13 @@ Partial Public Class Form1
                     If linetext.Contains("Audit date") = False Then
                         Dim txtLine() As String = linetext.Split(New Char() {","c})
                         If String.Compare(txtLine(0), "#1#") = 0 Then
-                            Array.Resize(snap, i3 + 1)
-                            snap(i3) = linetext
+                            Array.Resize(currentLines, i3 + 1)
+                            currentLines(i3) = linetext
                             i3 = i3 + 1
                         End If
                         If String.Compare(txtLine(0), "#9#") = 0 Then
-                            Array.Resize(snap, i3 + 1)
-                            snap(i3) = linetext
+                            Array.Resize(currentLines, i3 + 1)
+                            currentLines(i3) = linetext
                             i3 = i3 + 1
                         End If
                     End If
@@ -74,7 +74,7 @@ Partial Public Class Form1
                 s.Close()
 
                 Dim s2 As System.IO.StreamReader
-                s2 = New System.IO.StreamReader(StartupPath)
+                s2 = New System.IO.StreamReader(snapshotPath)
                 Dim line As String = Nothing
                 Dim i As Integer = 0
                 Do While s2.Peek() <> -1
@@ -84,30 +84,30 @@ Partial Public Class Form1
                     If line.Contains("Audit date") = False Then
                         Dim txtLine() As String = line.Split(New Char() {","c})
                         If String.Compare(txtLine(0), "#1#") = 0 Then
-                            Array.Resize(current, i + 1)
-                            current(i) = line
+                            Array.Resize(snapshotLines, i + 1)
+                            snapshotLines(i) = line
                             i = i + 1
                         End If
                         If String.Compare(txtLine(0), "#9#") = 0 Then
-                            Array.Resize(current, i + 1)
-                            current(i) = line
+                            Array.Resize(snapshotLines, i + 1)
+                            snapshotLines(i) = line
                             i = i + 1
                         End If
                     End If
                 Loop
                 s2.Close()
 
-                ' snap and current start empty for each host, so a file with no #1# or #9# line
-                ' is compared as empty.
+                ' currentLines and snapshotLines start empty for each host, so a file with no #1# or
+                ' #9# line is compared as empty.
                 Try
                     ' Except is a set difference over whole trimmed lines, field 1 included, and
-                    ' drops duplicates. queryF holds snapshot lines missing from the collection
-                    ' file; querys holds collection lines missing from the snapshot.
-                    Dim queryF = current.Except(snap)
-                    Dim querys = snap.Except(current)
+                    ' drops duplicates. snapshotOnly holds snapshot lines missing from the collection
+                    ' file; currentOnly holds collection lines missing from the snapshot.
+                    Dim snapshotOnly = snapshotLines.Except(currentLines)
+                    Dim currentOnly = currentLines.Except(snapshotLines)
 
                     ' A host is flagged when either file holds a line the other lacks.
-                    For Each item9 As String In queryF.Concat(querys)
+                    For Each item9 As String In snapshotOnly.Concat(currentOnly)
                         flag = True
                     Next
 
@@ -149,8 +149,8 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub ShowConfigDiff(Hostname As String)
 
-        Dim snap() As String = {}
-        Dim current() As String = {}
+        Dim currentLines() As String = {}
+        Dim snapshotLines() As String = {}
 
         Dim linetext As String
         Dim flag As Boolean
@@ -161,9 +161,9 @@ Partial Public Class Form1
 
 
         Dim collectionPath As String = AppPath + "\collectionDB\" & Hostname & ".txt"
-        Dim StartupPath As String = AppPath + "\SnapshotDB\" & Hostname & ".txt"
+        Dim snapshotPath As String = AppPath + "\SnapshotDB\" & Hostname & ".txt"
 
-        If (File.Exists(collectionPath) And File.Exists(StartupPath)) Then
+        If (File.Exists(collectionPath) And File.Exists(snapshotPath)) Then
             ' Rows are added to whatever lv3 already holds.
             lv3.Visible = True
             Dim s As System.IO.StreamReader
@@ -175,15 +175,15 @@ Partial Public Class Form1
 
                 Dim txtLine() As String = linetext.Split(New Char() {","c})
                 If String.Compare(txtLine(0), "#1#") = 0 Then
-                    Array.Resize(snap, i3 + 1)
-                    snap(i3) = linetext
+                    Array.Resize(currentLines, i3 + 1)
+                    currentLines(i3) = linetext
                     i3 = i3 + 1
                 End If
                 If String.Compare(txtLine(0), "#9#") = 0 Then
 
 
-                    Array.Resize(snap, i3 + 1)
-                    snap(i3) = linetext
+                    Array.Resize(currentLines, i3 + 1)
+                    currentLines(i3) = linetext
                     i3 = i3 + 1
 
                 End If
@@ -191,7 +191,7 @@ Partial Public Class Form1
             s.Close()
 
             Dim s2 As System.IO.StreamReader
-            s2 = New System.IO.StreamReader(StartupPath)
+            s2 = New System.IO.StreamReader(snapshotPath)
             Dim line As String = Nothing
             Dim i As Integer = 0
             Do While s2.Peek() <> -1
@@ -201,15 +201,15 @@ Partial Public Class Form1
                 Dim txtLine() As String = line.Split(New Char() {","c})
                 If String.Compare(txtLine(0), "#1#") = 0 Then
 
-                    Array.Resize(current, i + 1)
-                    current(i) = line
+                    Array.Resize(snapshotLines, i + 1)
+                    snapshotLines(i) = line
                     i = i + 1
 
                 End If
                 If String.Compare(txtLine(0), "#9#") = 0 Then
 
-                    Array.Resize(current, i + 1)
-                    current(i) = line
+                    Array.Resize(snapshotLines, i + 1)
+                    snapshotLines(i) = line
                     i = i + 1
 
                 End If
@@ -217,14 +217,14 @@ Partial Public Class Form1
             s2.Close()
 
             ' Both arrays start empty, so a file with no #1# or #9# line compares as empty.
-            Dim queryF = current.Except(snap)
-            Dim querys = snap.Except(current)
+            Dim snapshotOnly = snapshotLines.Except(currentLines)
+            Dim currentOnly = currentLines.Except(snapshotLines)
 
 
             ' Each differing line needs at least four comma-separated fields, or txtLine(3)
             ' throws. Example: snapshot "#9#,d,Prog,1.0" against collection "#9#,d,Prog,1.1" gives
             ' one Snapshot row and one Current row for Prog.
-            For Each item9 As String In queryF
+            For Each item9 As String In snapshotOnly
                 flag = True
                 Dim txtLine() As String = Convert.ToString(item9).Split(New Char() {","c})
                 If String.Compare(txtLine(0), "#1#") = 0 Or String.Compare(txtLine(0), "#9#") = 0 Then
@@ -242,7 +242,7 @@ Partial Public Class Form1
 
             Next
 
-            For Each item As String In querys
+            For Each item As String In currentOnly
 
 
                 Dim txtLine() As String = Convert.ToString(item).Split(New Char() {","c})
@@ -286,8 +286,8 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub ShowConfigDiff_old(Hostname As String)
 
-        Dim snap() As String = {}
-        Dim current() As String = {}
+        Dim currentLines() As String = {}
+        Dim snapshotLines() As String = {}
 
         Dim linetext As String
         Dim flag As Boolean
@@ -298,15 +298,15 @@ Partial Public Class Form1
 
         Dim di As New IO.DirectoryInfo(AppPath + "\collectionDB")
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.txt")
-        Dim StartupPath As String
+        Dim snapshotPath As String
         Dim collectionPath As String
 
 
 
         collectionPath = AppPath + "\collectionDB\" & Hostname & ".txt"
-        StartupPath = AppPath + "\SnapshotDB\" & Hostname & ".txt"
+        snapshotPath = AppPath + "\SnapshotDB\" & Hostname & ".txt"
 
-        If (File.Exists(collectionPath) And File.Exists(StartupPath)) Then
+        If (File.Exists(collectionPath) And File.Exists(snapshotPath)) Then
             lv3.Visible = True
             Dim s As System.IO.StreamReader
             s = New System.IO.StreamReader(collectionPath)
@@ -317,15 +317,15 @@ Partial Public Class Form1
 
                 Dim txtLine() As String = linetext.Split(New Char() {","c})
                 If String.Compare(txtLine(0), "#1#") = 0 Then
-                    Array.Resize(snap, i3 + 1)
-                    snap(i3) = linetext
+                    Array.Resize(currentLines, i3 + 1)
+                    currentLines(i3) = linetext
                     i3 = i3 + 1
                 End If
                 If String.Compare(txtLine(0), "#9#") = 0 Then
 
 
-                    Array.Resize(snap, i3 + 1)
-                    snap(i3) = linetext
+                    Array.Resize(currentLines, i3 + 1)
+                    currentLines(i3) = linetext
                     i3 = i3 + 1
 
                 End If
@@ -333,7 +333,7 @@ Partial Public Class Form1
             s.Close()
 
             Dim s2 As System.IO.StreamReader
-            s2 = New System.IO.StreamReader(StartupPath)
+            s2 = New System.IO.StreamReader(snapshotPath)
             Dim line As String = Nothing
             Dim i As Integer = 0
             Do While s2.Peek() <> -1
@@ -343,26 +343,26 @@ Partial Public Class Form1
                 Dim txtLine() As String = line.Split(New Char() {","c})
                 If String.Compare(txtLine(0), "#1#") = 0 Then
 
-                    Array.Resize(current, i + 1)
-                    current(i) = line
+                    Array.Resize(snapshotLines, i + 1)
+                    snapshotLines(i) = line
                     i = i + 1
 
                 End If
                 If String.Compare(txtLine(0), "#9#") = 0 Then
 
-                    Array.Resize(current, i + 1)
-                    current(i) = line
+                    Array.Resize(snapshotLines, i + 1)
+                    snapshotLines(i) = line
                     i = i + 1
 
                 End If
             Loop
             s2.Close()
 
-            Dim queryF = current.Except(snap)
-            Dim querys = snap.Except(current)
+            Dim snapshotOnly = snapshotLines.Except(currentLines)
+            Dim currentOnly = currentLines.Except(snapshotLines)
 
 
-            For Each item9 As String In queryF
+            For Each item9 As String In snapshotOnly
                 flag = True
                 Dim txtLine() As String = Convert.ToString(item9).Split(New Char() {","c})
                 If String.Compare(txtLine(0), "#1#") = 0 Or String.Compare(txtLine(0), "#9#") = 0 Then
@@ -380,7 +380,7 @@ Partial Public Class Form1
 
             Next
 
-            For Each item As String In querys
+            For Each item As String In currentOnly
 
 
                 Dim txtLine() As String = Convert.ToString(item).Split(New Char() {","c})
