@@ -52,7 +52,7 @@ Partial Public Class Form1
             Dim creadPath As String = AppPath & "\Altcreads.txt"
 
             ' If the file is absent, no connection is attempted. connectOK stays False, and the
-            ' error sent at 963 carries no message text.
+            ' error sent at the end of the audit carries no message text.
             If File.Exists(creadPath) Then
                 Using credFile As New StreamReader(creadPath)
                     ' Each line of the file is one encrypted credential record, and records are tried
@@ -225,8 +225,8 @@ determineArch:
                     sOSArch = mo("SystemType")
 
                     ' Only the exact text "x64-based PC" counts as 64-bit; any other value,
-                    ' including null, is recorded as 32-bit. sArchitecture also decides at 699
-                    ' whether the 64-bit software view is queried.
+                    ' including null, is recorded as 32-bit. sArchitecture also decides in the
+                    ' software section whether the 64-bit software view is queried.
                     If sOSArch = "x64-based PC" Then
                         sArchitecture = "64-bit"
                         strAuditString.Append(vbCrLf & "#1#" & ",Operating system information,Architecture," & sArchitecture)
@@ -728,7 +728,7 @@ determineArch:
                     End If
                     ' These context values make StdRegProv use the 32-bit registry view and fail
                     ' rather than fall back. On 64-bit Windows this reads the 32-bit Uninstall
-                    ' entries, and the pass at 713 reads the native ones.
+                    ' entries, and the 64-bit pass below reads the native ones.
                     objWMIServices.Options.Context.Add("__ProviderArchitecture", 32)
                     objWMIServices.Options.Context.Add("__RequiredArchitecture", True)
                     objWMIServices.Connect()
@@ -756,7 +756,7 @@ determineArch:
                         objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
                         strTemp = objWMIComputers3.Item("sValue")
                         ' usString is filled only when a DisplayName exists. Subkeys without one
-                        ' write no row, because usString is cleared again at 694.
+                        ' write no row, because usString is cleared again at the end of each subkey.
                         If Not strTemp = "" Then usString = Trim(strTemp)
 
                         objMethodParams3 = objStdRegProv3.GetMethodParameters("GetStringValue")
