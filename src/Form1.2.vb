@@ -614,13 +614,13 @@ license:
 
     ''' <summary>
     ''' Applies one status update from an audit worker. Rows are matched by exact host text, so
-    ''' duplicate host names all receive the same update. Each "Finished" message lowers AssThread
-    ''' by one.
+    ''' duplicate host names all receive the same update. Each "Finished" message lowers
+    ''' AssignedThreads by one.
     ''' </summary>
     Private Sub receiveListItem(ByVal HostnameStr As String, ByVal StatusStr As String, ByVal MsgStr As String)
 
         If StatusStr = "Finished" Then
-            AssThread -= 1
+            AssignedThreads -= 1
         End If
 
         Dim z, place, success, failure, i As Integer

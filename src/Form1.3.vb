@@ -11,12 +11,12 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub tmrThread_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrThread.Tick
-        ' The limit is zero-based against AssThread. For example, MaxThreads 5 gives x = 4, so
-        ' this tick stops once five workers have been counted.
+        ' The limit is zero-based against AssignedThreads. For example, MaxThreads 5 gives x = 4,
+        ' so this tick stops once five workers have been counted.
         Dim x As Integer = CInt(My.Settings.MaxThreads) - 1
 
         For i = 0 To lv1.Items.Count - 1
-            If AssThread > x Then
+            If AssignedThreads > x Then
                 Exit For
             Else
                 ' A row is picked up only when its status is none of "-", "Working" or "Finished".
@@ -30,7 +30,7 @@ Partial Public Class Form1
                     pbshowArrowright.Visible = False
                     lblMain.Text = ""
 
-                    AssThread = AssThread + 1
+                    AssignedThreads = AssignedThreads + 1
 
                     Dim args As New ArgumentType
                     args._Hostname = lv1.Items(i).Text

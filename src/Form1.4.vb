@@ -49,12 +49,12 @@ Partial Public Class Form1
         Dim passWord As String
         If useAlt Then
             SendUpdate(Hostname, "Working", "Trying with alternate credentials..")
-            Dim creadPath As String = AppPath & "\Altcreads.txt"
+            Dim credPath As String = AppPath & "\Altcreads.txt"
 
             ' If the file is absent, no connection is attempted. connectOK stays False, and the
             ' error sent at the end of the audit carries no message text.
-            If File.Exists(creadPath) Then
-                Using credFile As New StreamReader(creadPath)
+            If File.Exists(credPath) Then
+                Using credFile As New StreamReader(credPath)
                     ' Each line of the file is one encrypted credential record, and records are tried
                     ' in file order. The first record that returns a Win32_ComputerSystem row ends the
                     ' loop through continueAudit, so later records are never tried.
@@ -741,20 +741,20 @@ determineArch:
                     objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                     objMethodParams3.SetPropertyValue("sSubKeyName", regPath)
 
-                    Dim objWMIComputers3 As ManagementBaseObject = objStdRegProv3.InvokeMethod("EnumKey", objMethodParams3, Nothing)
+                    Dim objOutParams3 As ManagementBaseObject = objStdRegProv3.InvokeMethod("EnumKey", objMethodParams3, Nothing)
                     ' Get the list of sub-keys under the registry key
-                    Dim strSubkeys3() As String = objWMIComputers3.Properties("sNames").Value
+                    Dim strSubkeys32() As String = objOutParams3.Properties("sNames").Value
                     Dim sSoftwares As String
                     Dim usString As String
                     Dim userDetails As String
-                    For Each sSoftwares In strSubkeys3
+                    For Each sSoftwares In strSubkeys32
 
                         objMethodParams3 = objStdRegProv3.GetMethodParameters("GetStringValue")
                         objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                         objMethodParams3.SetPropertyValue("sSubKeyName", regPath & sSoftwares)
                         objMethodParams3.SetPropertyValue("sValueName", "DisplayName")
-                        objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
-                        strTemp = objWMIComputers3.Item("sValue")
+                        objOutParams3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
+                        strTemp = objOutParams3.Item("sValue")
                         ' usString is filled only when a DisplayName exists. Subkeys without one
                         ' write no row, because usString is cleared again at the end of each subkey.
                         If Not strTemp = "" Then usString = Trim(strTemp)
@@ -763,8 +763,8 @@ determineArch:
                         objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                         objMethodParams3.SetPropertyValue("sSubKeyName", regPath & sSoftwares)
                         objMethodParams3.SetPropertyValue("sValueName", "DisplayVersion")
-                        objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
-                        strTemp = objWMIComputers3.Item("sValue")
+                        objOutParams3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
+                        strTemp = objOutParams3.Item("sValue")
                         ' The version is read only for named entries. A missing DisplayVersion
                         ' reaches Trim as Nothing, which gives an empty version field.
                         If Not usString = "" Then userDetails = Trim(strTemp)
@@ -806,25 +806,25 @@ determineArch:
                         objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                         objMethodParams3.SetPropertyValue("sSubKeyName", regPath)
 
-                        objWMIComputers3 = objStdRegProv3.InvokeMethod("EnumKey", objMethodParams3, Nothing)
+                        objOutParams3 = objStdRegProv3.InvokeMethod("EnumKey", objMethodParams3, Nothing)
                         ' Get the list of sub-keys under the registry key
-                        Dim strSubkeysSSS As String() = objWMIComputers3.Properties("sNames").Value
-                        For Each sSoftwares In strSubkeysSSS
+                        Dim strSubkeys64 As String() = objOutParams3.Properties("sNames").Value
+                        For Each sSoftwares In strSubkeys64
 
                             objMethodParams3 = objStdRegProv3.GetMethodParameters("GetStringValue")
                             objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                             objMethodParams3.SetPropertyValue("sSubKeyName", regPath & sSoftwares)
                             objMethodParams3.SetPropertyValue("sValueName", "DisplayName")
-                            objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
-                            strTemp = objWMIComputers3.Item("sValue")
+                            objOutParams3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
+                            strTemp = objOutParams3.Item("sValue")
                             If Not strTemp = "" Then usString = Trim(strTemp)
 
                             objMethodParams3 = objStdRegProv3.GetMethodParameters("GetStringValue")
                             objMethodParams3.SetPropertyValue("hDefKey", CLng(HKey.LOCAL_MACHINE))
                             objMethodParams3.SetPropertyValue("sSubKeyName", regPath & sSoftwares)
                             objMethodParams3.SetPropertyValue("sValueName", "DisplayVersion")
-                            objWMIComputers3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
-                            strTemp = objWMIComputers3.Item("sValue")
+                            objOutParams3 = objStdRegProv3.InvokeMethod("GetStringValue", objMethodParams3, Nothing)
+                            strTemp = objOutParams3.Item("sValue")
                             If Not usString = "" Then userDetails = Trim(strTemp)
 
                             If Not usString = "" Then strAuditString.Append(vbCrLf & "#9#" & ",Installed Softwares (64bit)," & usString & "," & userDetails)

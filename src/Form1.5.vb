@@ -38,7 +38,7 @@ Partial Public Class Form1
             Dim keyOffset As Integer = 52
             Dim keyEnd As Integer = 67
 
-            Dim psMAPS() As String = {"B", "C", "D", "F", "G", "H", "J", "K", "M", "P", "Q", "R", "T", "V", "W", "X", "Y", "2", "3", "4", "6", "7", "8", "9"}
+            Dim keyDigits() As String = {"B", "C", "D", "F", "G", "H", "J", "K", "M", "P", "Q", "R", "T", "V", "W", "X", "Y", "2", "3", "4", "6", "7", "8", "9"}
             Dim Last As Integer = 29
             Dim KeyLen As Integer = 15
             Dim DPID(0 To 15) As String '  LBound = 0  ,  UBound = 15
@@ -70,7 +70,7 @@ Partial Public Class Form1
                     Next
                     ' The remainder, 0 to 23, indexes the 24-character alphabet; for example, a
                     ' remainder of 17 gives "2".
-                    sPK.Append(psMAPS(acc))
+                    sPK.Append(keyDigits(acc))
                 End If
             Next
 

@@ -31,7 +31,7 @@ Partial Public Class Form1
     ''' </summary>
     Dim Workers() As System.ComponentModel.BackgroundWorker
     Dim ThreadCount As Integer
-    Dim AssThread As Integer
+    Dim AssignedThreads As Integer
     Public AuditInProg As Boolean
     Dim SelectedHostname As String
     Dim AltUser As String

@@ -67,11 +67,11 @@ Public Class frmEnumnet
         For Each myItem In mysellist
             ' The one DirectoryEntry is repointed at each checked group in turn.
             mydomain.Path = "WinNT://" & myItem.Text
-            Dim domanroot As New TreeNode(".." & myItem.Text)
-            Form1.Tv1.Nodes.Add(domanroot)
-            domanroot.ImageIndex = 5
-            domanroot.StateImageIndex = 5
-            domanroot.SelectedImageIndex = 5
+            Dim domainRoot As New TreeNode(".." & myItem.Text)
+            Form1.Tv1.Nodes.Add(domainRoot)
+            domainRoot.ImageIndex = 5
+            domainRoot.StateImageIndex = 5
+            domainRoot.SelectedImageIndex = 5
             For Each myChild As DirectoryServices.DirectoryEntry In mydomain.Children
                 If myChild.SchemaClassName = "Computer" Then
                     ' Counted across all checked groups; with none checked the tree stays empty
@@ -81,7 +81,7 @@ Public Class frmEnumnet
                     compname.ImageIndex = 4
                     compname.SelectedImageIndex = 4
                     compname.StateImageIndex = 4
-                    domanroot.Nodes.Add(compname)
+                    domainRoot.Nodes.Add(compname)
                     compname.Collapse()
                 End If
                 myChild.Dispose()
